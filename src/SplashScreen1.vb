@@ -1,0 +1,23 @@
+Partial Public NotInheritable Class SplashScreen1
+
+    Private Sub SplashScreen1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ' Set up the dialog text at runtime according to the application's assembly information.  
+
+        '...Assembly Title.
+        If My.Application.Info.Title <> "" Then
+            ApplicationTitle.Text = My.Application.Info.Title
+            ApplicationTitle.Text &= Chr(13) & "for"
+            ApplicationTitle.Text &= Chr(13) & "Windows"
+        Else
+            ApplicationTitle.Text = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
+            ApplicationTitle.Text &= Chr(13) & "for"
+            ApplicationTitle.Text &= Chr(13) & "Windows"
+        End If
+
+
+    End Sub
+
+    Private Sub MainLayoutPanel_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles MainLayoutPanel.Paint
+
+    End Sub
+End Class
