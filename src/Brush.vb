@@ -29,6 +29,16 @@ Public Class Brush
 
 #Region "Public Methods"
 
+    Public Sub New(ByRef pb As PictureBox, ByRef bmp As Bitmap, ByRef ur As UndoRedo, color As Color, linesize As Integer)
+        Me.pb_draw = pb
+        Me.bmp_draw = bmp
+        Me.gfx_draw = Graphics.FromImage(bmp)
+        Me.brush_draw = New SolidBrush(color)
+        Me.mirror = New Mirror(pb)
+        Me.ur_draw = ur
+        Me.bmp_save = New Bitmap(1, 1)
+    End Sub
+
     ''' <summary>
     ''' brush_draw must already hold a SolidBrush, since only its Color is set here. An unmatched
     ''' brush type leaves size at its previous value.
@@ -117,13 +127,13 @@ Public Class Brush
 
                 ''Draw mirror if mode
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawSquare(pnt_m_y)
                         newcollection.Add(pnt_m_y)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawSquare(pnt_m_x)
                         newcollection.Add(pnt_m_x)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawSquare(pnt_m_y)
                         Me.DrawSquare(pnt_m_x)
                         Me.DrawSquare(pnt_m_xy)
@@ -138,13 +148,13 @@ Public Class Brush
 
                 ''Draw mirror
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawCircle(pnt_m_y)
                         newcollection.Add(pnt_m_y)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawCircle(pnt_m_x)
                         newcollection.Add(pnt_m_x)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawCircle(pnt_m_y)
                         Me.DrawCircle(pnt_m_x)
                         Me.DrawCircle(pnt_m_xy)
@@ -159,13 +169,13 @@ Public Class Brush
 
                 ''Draw mirror
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawChalkVert(pnt_m_y)
                         newcollection.Add(pnt_m_y)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawChalkVert(pnt_m_x)
                         newcollection.Add(pnt_m_x)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawChalkVert(pnt_m_y)
                         Me.DrawChalkVert(pnt_m_x)
                         Me.DrawChalkVert(pnt_m_xy)
@@ -180,13 +190,13 @@ Public Class Brush
 
                 ''Draw mirror
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawChalkHori(pnt_m_y)
                         newcollection.Add(pnt_m_y)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawChalkHori(pnt_m_x)
                         newcollection.Add(pnt_m_x)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawChalkHori(pnt_m_y)
                         Me.DrawChalkHori(pnt_m_x)
                         Me.DrawChalkHori(pnt_m_xy)
@@ -224,15 +234,15 @@ Public Class Brush
 
                 ''Draw mirror if mode
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawSquare(line_m_y)
                         newcollection.Add(line_m_y.off)
                         newcollection.Add(line_m_y.pos)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawSquare(line_m_x)
                         newcollection.Add(line_m_x.off)
                         newcollection.Add(line_m_x.pos)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawSquare(line_m_y)
                         Me.DrawSquare(line_m_x)
                         Me.DrawSquare(line_m_xy)
@@ -251,15 +261,15 @@ Public Class Brush
 
                 ''Draw mirror if mode
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawCircle(line_m_y)
                         newcollection.Add(line_m_y.off)
                         newcollection.Add(line_m_y.pos)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawCircle(line_m_x)
                         newcollection.Add(line_m_x.off)
                         newcollection.Add(line_m_x.pos)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawCircle(line_m_y)
                         Me.DrawCircle(line_m_x)
                         Me.DrawCircle(line_m_xy)
@@ -278,15 +288,15 @@ Public Class Brush
 
                 ''Draw mirror if mode
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawChalkVert(line_m_y)
                         newcollection.Add(line_m_y.off)
                         newcollection.Add(line_m_y.pos)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawChalkVert(line_m_x)
                         newcollection.Add(line_m_x.off)
                         newcollection.Add(line_m_x.pos)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawChalkVert(line_m_y)
                         Me.DrawChalkVert(line_m_x)
                         Me.DrawChalkVert(line_m_xy)
@@ -305,15 +315,15 @@ Public Class Brush
 
                 ''Draw mirror if mode
                 Select Case Me.currentMode
-                    Case GlobalClass.MMODE.VMirrorNormal
+                    Case GlobalClass.MMODE.VERT
                         Me.DrawChalkHori(line_m_y)
                         newcollection.Add(line_m_y.off)
                         newcollection.Add(line_m_y.pos)
-                    Case GlobalClass.MMODE.HMirrorNormal
+                    Case GlobalClass.MMODE.HORI
                         Me.DrawChalkHori(line_m_x)
                         newcollection.Add(line_m_x.off)
                         newcollection.Add(line_m_x.pos)
-                    Case GlobalClass.MMODE.VHMirrorNormal
+                    Case GlobalClass.MMODE.QUAD
                         Me.DrawChalkHori(line_m_y)
                         Me.DrawChalkHori(line_m_x)
                         Me.DrawChalkHori(line_m_xy)

@@ -19,6 +19,9 @@ Partial Public Class Form1
         System.Threading.Thread.CurrentThread.CurrentUICulture = New  _
         System.Globalization.CultureInfo("en-US", False)
 
+        SplashScreen1.Show()
+        Application.Run(My.Forms.Form1)
+
     End Sub
 
     '--------------------------------------------------------------------------------

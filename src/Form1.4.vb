@@ -3,6 +3,65 @@ Partial Public Class Form1
 
 #Region "Load"
     ''' <summary>
+    ''' Builds the view and the 512 x 512 canvas, sets the defaults the buttons show, creates the
+    ''' tools, then checks the product key. Without a valid key the program stays in the demo.
+    ''' </summary>
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        new_size = New Point(512, 512)
+        new_backcolor = Color.White
+        max_size = New Point(4096, 4096)
+        bmp_draw = New Bitmap(pbDraw.Width, pbDraw.Height)
+        bmp_canvas = New Bitmap(new_size.X, new_size.Y)
+        Dim g As Graphics = Graphics.FromImage(bmp_canvas)
+        g.Clear(new_backcolor)
+        g.Dispose()
+        Run_CopyBitmapToBitmap(bmp_canvas, bmp_draw)
+        pbDraw.Image = bmp_draw
+        mouse = New Mouse(pbDraw)
+        ur_draw = New UndoRedo(pbDraw, bmp_draw)
+
+        currentLeftColor = Color.Black
+        currentRightColor = Color.White
+        currentLinesize = 1
+        currentMode = GlobalClass.MMODE.QUAD
+        currentTool = GlobalClass.TOOL.PENCIL
+        currentShapeboxShape = GlobalClass.SHAPE.TRIANGLE
+        currentBrushType = GlobalClass.BRUSHTYPE.SQUARE
+
+        ' One Save As entry per format in GlobalClass.EXTENSION order, since FilterIndex is stored
+        ' as savedExt.
+        fileFilter = "BMP (*.bmp)|*.bmp|JPG (*.jpg)|*.jpg|GIF (*.gif)|*.gif|TIF (*.tif)|*.tif|PNG (*.png)|*.png"
+        fileFilterAll = "Images (*.bmp;*.jpg;*.gif;*.tif;*.png)|*.bmp;*.jpg;*.gif;*.tif;*.png"
+        lastOpenedDirectory = SympleArt_Fold
+        lastSavedDirectory = SympleArt_Fold
+
+        Load_SetupPictureBoxes()
+        Load_SetupButtons()
+        Load_SetupPencil()
+        Load_SetupBrush()
+        Load_SetupSelectbox()
+        Load_SetupShapebox()
+        Load_SetupEyedropper()
+        Run_ToolSettings()
+
+        If IO.File.Exists(SympleArt_Full) Then
+            LoadFile_ProductKey()
+        Else
+            Get_User_ProductKey()
+        End If
+        Validate_ProductKey()
+        If SympleArt_Valid Then
+            SaveFile_ProductKey()
+            SympleArt_Demo = False
+        End If
+        isDemo = SympleArt_Demo
+        If isDemo Then
+            Run_DemoParameters()
+        End If
+
+        SplashScreen1.Close()
+    End Sub
+    ''' <summary>
     ''' Each tool keeps the bitmaps and undo object passed here. A later canvas replacement reaches
     ''' the tools only through Run_ToolSettings.
     ''' </summary>

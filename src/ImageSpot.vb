@@ -8,6 +8,14 @@ Public Class ImageSpot
     Private image As Bitmap
     Private spot As Point
 
+    ''' <summary>
+    ''' Keeps its own copy of the bitmap, since the tools dispose theirs right after handing it over.
+    ''' </summary>
+    Public Sub New(ByRef bmp As Bitmap, ByRef spot As Point)
+        Me.image = New Bitmap(bmp)
+        Me.spot = spot
+    End Sub
+
     Public Function GetImage()
         Return image
     End Function

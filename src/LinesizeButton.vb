@@ -167,4 +167,26 @@ Public Class LinesizeButton
 
     Public Delegate Sub Send(ByVal value As Integer)
 
+#Region "Setup"
+    ''' <summary>
+    ''' The four points pick the cells of the not-pressed, not-pressed hover, pressed and pressed
+    ''' hover tiles in bmp; each tile is the picture box's size.
+    ''' </summary>
+    Public Sub Setup(ByVal send As Send, ByRef bmp As Bitmap, ByRef pb As PictureBox, ByVal npout As Point, ByVal npover As Point, ByVal pout As Point, ByVal pover As Point, ByVal press As Boolean)
+        ref = send
+        bmp_pics = bmp
+        pb_draw = pb
+        pos_npout = npout
+        pos_npover = npover
+        pos_pout = pout
+        pos_pover = pover
+        pressed = press
+        loc_zero = New Point(0, 0)
+        size_btn = New Point(pb.Width, pb.Height)
+        bmp_draw = New Bitmap(pb.Width, pb.Height)
+        gfx_draw = Graphics.FromImage(bmp_draw)
+        runPaint = True
+    End Sub
+#End Region
+
 End Class

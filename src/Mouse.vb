@@ -10,6 +10,10 @@ Public Class Mouse
 
     Private left_release_pos, right_release_pos As Point
 
+    Public Sub New(ByVal pb As PictureBox)
+        pb_draw = pb
+    End Sub
+
     ''' <summary>
     ''' Positions are in pb_draw client coordinates, not screen coordinates.
     ''' </summary>

@@ -8,7 +8,7 @@ Public Class Pencil
 
     Private mirror As Mirror
 
-    Private currentMode As MMODE
+    Private currentMode As GlobalClass.MMODE
     Private draw_offset As Point
 
     Private ur_draw As UndoRedo
@@ -17,12 +17,23 @@ Public Class Pencil
     Private pnt_tl As Point
     Private pnt_br As Point
 
+    Public Sub New(ByRef pb As PictureBox, ByRef bmp As Bitmap, ByRef canvas As Bitmap, ByRef ur As UndoRedo, color As Color, linesize As Integer)
+        pb_draw = pb
+        bmp_draw = bmp
+        gfx_draw = Graphics.FromImage(bmp_draw)
+        pen_draw = New Pen(color, linesize)
+        bmp_canvas = canvas
+        mirror = New Mirror(pb)
+        ur_draw = ur
+        bmp_save = New Bitmap(1, 1)
+    End Sub
+
     ''' <summary>
     ''' The canvas bitmap is kept by reference, so every later draw and snapshot works on the
     ''' caller's bitmap. The offset is copied field by field, so later changes to the caller's point
     ''' have no effect.
     ''' </summary>
-    Public Sub Set_pencil_settings(ByRef canvas As Bitmap, ByRef offset As Point, color As Color, linesize As Integer, mode As MMODE)
+    Public Sub Set_pencil_settings(ByRef canvas As Bitmap, ByRef offset As Point, color As Color, linesize As Integer, mode As GlobalClass.MMODE)
         pen_draw.Color = color
         pen_draw.Width = linesize
         currentMode = mode
@@ -47,13 +58,13 @@ Public Class Pencil
         ' All three mirror points are computed, but only those for the current mode are drawn and
         ' counted.
         Select Case currentMode
-            Case MMODE.mirror_y
+            Case GlobalClass.MMODE.VERT
                 Draw_dot(pnt1)
                 collection.Add(pnt1)
-            Case MMODE.mirror_x
+            Case GlobalClass.MMODE.HORI
                 Draw_dot(pnt2)
                 collection.Add(pnt2)
-            Case MMODE.mirror_xy
+            Case GlobalClass.MMODE.QUAD
                 Draw_dot(pnt1)
                 Draw_dot(pnt2)
                 Draw_dot(pnt3)
@@ -75,15 +86,15 @@ Public Class Pencil
         collection.Add(line.off)
         collection.Add(line.pos)
         Select Case currentMode
-            Case MMODE.mirror_y
+            Case GlobalClass.MMODE.VERT
                 Draw_line(line1)
                 collection.Add(line1.off)
                 collection.Add(line1.pos)
-            Case MMODE.mirror_x
+            Case GlobalClass.MMODE.HORI
                 Draw_line(line2)
                 collection.Add(line2.off)
                 collection.Add(line2.pos)
-            Case MMODE.mirror_xy
+            Case GlobalClass.MMODE.QUAD
                 Draw_line(line1)
                 Draw_line(line2)
                 Draw_line(line3)

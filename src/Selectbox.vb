@@ -46,6 +46,24 @@ Public Class Selectbox
     Private bmp_save As Bitmap
     Private ur_draw As UndoRedo
 
+    Public Sub New(ByRef pb As PictureBox, ByRef bmp As Bitmap, ByRef ur As UndoRedo)
+        pb_draw = pb
+        bmp_draw = bmp
+        gfx_draw = Graphics.FromImage(bmp_draw)
+        dumby_draw = New Bitmap(bmp_draw.Width, bmp_draw.Height)
+        bmp_rectangle = New Bitmap(1, 1)
+        bmp_cover = New Bitmap(1, 1)
+        bmp_selection = New Bitmap(1, 1)
+        bmp_selection_copy = New Bitmap(1, 1)
+        bmp_splitx = New Bitmap(1, 1)
+        bmp_splity = New Bitmap(1, 1)
+        bmp_splitxy = New Bitmap(1, 1)
+        bmp_save = New Bitmap(1, 1)
+        pen_draw = New Pen(Color.Black)
+        pen_draw.DashStyle = Drawing2D.DashStyle.Dash
+        ur_draw = ur
+    End Sub
+
     ''' <summary>
     ''' The Bitmap is a reference type, so this draws into the same canvas object the caller holds.
     ''' </summary>

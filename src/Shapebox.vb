@@ -46,6 +46,20 @@ Public Class Shapebox
     Private bmp_save As Bitmap
     Private rect_save As Rectangle
 
+    Public Sub New(ByRef pb As PictureBox, ByRef bmp As Bitmap, ByRef canvas As Bitmap, ByRef ur As UndoRedo, color As Color, linesize As Integer, back As Color)
+        pb_draw = pb
+        bmp_draw = bmp
+        gfx_draw = Graphics.FromImage(bmp_draw)
+        pen_draw = New Pen(color, linesize)
+        bmp_canvas = canvas
+        bmp_oi = New Bitmap(bmp_draw.Width, bmp_draw.Height)
+        gfx_oi = Graphics.FromImage(bmp_oi)
+        backColor = back
+        mirror = New Mirror(pb)
+        ur_draw = ur
+        bmp_save = New Bitmap(1, 1)
+    End Sub
+
     ''' <summary>
     ''' The canvas is kept by reference, so later commits draw into the caller's Bitmap. The offset
     ''' is copied field by field, so changing the caller's Point afterwards does not move the
@@ -200,13 +214,13 @@ Public Class Shapebox
         gfx_draw.DrawPolygon(pen_draw, points)
 
         Select Case currentMode
-            Case GlobalClass.MMODE.NO_MIRROR
+            Case GlobalClass.MMODE.FREE
                 'do nothing
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Draw_3point_MirrorY(point1, point2, point3)
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Draw_3point_MirrorX(point1, point2, point3)
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Draw_3point_MirrorY(point1, point2, point3)
                 Draw_3point_MirrorX(point1, point2, point3)
                 Draw_3point_MirrorXY(point1, point2, point3)
@@ -224,13 +238,13 @@ Public Class Shapebox
         gfx_draw.DrawPolygon(pen_draw, points)
 
         Select Case currentMode
-            Case GlobalClass.MMODE.NO_MIRROR
+            Case GlobalClass.MMODE.FREE
                 'do nothing
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Draw_4point_MirrorY(point1, point2, point3, point4)
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Draw_4point_MirrorX(point1, point2, point3, point4)
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Draw_4point_MirrorY(point1, point2, point3, point4)
                 Draw_4point_MirrorX(point1, point2, point3, point4)
                 Draw_4point_MirrorXY(point1, point2, point3, point4)
@@ -252,13 +266,13 @@ Public Class Shapebox
         gfx_draw.DrawPolygon(pen_draw, points)
 
         Select Case currentMode
-            Case GlobalClass.MMODE.NO_MIRROR
+            Case GlobalClass.MMODE.FREE
                 'do nothing
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Draw_4point_MirrorY(point1, point2, point3, point4)
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Draw_4point_MirrorX(point1, point2, point3, point4)
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Draw_4point_MirrorY(point1, point2, point3, point4)
                 Draw_4point_MirrorX(point1, point2, point3, point4)
                 Draw_4point_MirrorXY(point1, point2, point3, point4)
@@ -289,13 +303,13 @@ Public Class Shapebox
         gfx_draw.DrawPolygon(pen_draw, points)
 
         Select Case currentMode
-            Case GlobalClass.MMODE.NO_MIRROR
+            Case GlobalClass.MMODE.FREE
                 'do nothing
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Draw_10point_MirrorY(point1, point2, point3, point4, point5, point6, point7, point8, point9, point10)
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Draw_10point_MirrorX(point1, point2, point3, point4, point5, point6, point7, point8, point9, point10)
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Draw_10point_MirrorY(point1, point2, point3, point4, point5, point6, point7, point8, point9, point10)
                 Draw_10point_MirrorX(point1, point2, point3, point4, point5, point6, point7, point8, point9, point10)
                 Draw_10point_MirrorXY(point1, point2, point3, point4, point5, point6, point7, point8, point9, point10)
@@ -346,13 +360,13 @@ Public Class Shapebox
 
         'mirror
         Select Case currentMode
-            Case GlobalClass.MMODE.NO_MIRROR
+            Case GlobalClass.MMODE.FREE
                 'do nothing
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Drawline(mirror.GetMirrorY(line_normal))
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Drawline(mirror.GetMirrorX(line_normal))
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Drawline(mirror.GetMirrorY(line_normal))
                 Drawline(mirror.GetMirrorX(line_normal))
                 Drawline(mirror.GetMirrorXY(line_normal))
@@ -365,7 +379,7 @@ Public Class Shapebox
 
     ''' <summary>
     ''' Mirrored boxes keep their size and move only the origin. With picture box height 200, Y 10
-    ''' and Height 30, the Y-mirrored box starts at 200 - 40 - 1 = 159. There is no NO_MIRROR case,
+    ''' and Height 30, the Y-mirrored box starts at 200 - 40 - 1 = 159. There is no FREE case,
     ''' so any mode not listed draws only the original ellipse.
     ''' </summary>
     Private Sub Draw_Circle()
@@ -376,11 +390,11 @@ Public Class Shapebox
         Drawcircle(rect_shape)
 
         Select Case currentMode
-            Case GlobalClass.MMODE.MIRROR_Y
+            Case GlobalClass.MMODE.VERT
                 Drawcircle(dataMirrorY)
-            Case GlobalClass.MMODE.MIRROR_X
+            Case GlobalClass.MMODE.HORI
                 Drawcircle(dataMirrorX)
-            Case GlobalClass.MMODE.MIRROR_XY
+            Case GlobalClass.MMODE.QUAD
                 Drawcircle(dataMirrorY)
                 Drawcircle(dataMirrorX)
                 Drawcircle(dataMirrorXY)
@@ -421,7 +435,7 @@ Public Class Shapebox
     End Sub
 
     ''' <summary>
-    ''' Flipping both axes gives the point opposite through the centre, so MIRROR_XY ends with four
+    ''' Flipping both axes gives the point opposite through the centre, so QUAD ends with four
     ''' copies: the shape itself plus the Y, X and XY copies.
     ''' </summary>
     Private Sub Draw_3point_MirrorXY(pnt1 As Point, pnt2 As Point, pnt3 As Point)

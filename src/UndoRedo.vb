@@ -33,6 +33,16 @@ Public Class UndoRedo
     Private positionDIS As POSDIS
     Private offset_draw As Point
 
+    Public Sub New(ByRef pb As PictureBox, ByRef bmp As Bitmap)
+        Me.pb_draw = pb
+        Me.bmp_draw = bmp
+        Me.urStack = New Stack
+        Me.upperStack = New Stack
+        Me.stackMax = 20
+        Me.ClearDIS()
+        Me.positionDIS = POSDIS.REDO
+    End Sub
+
     ''' <summary>
     ''' Point is a structure, so the offset is copied here. Later changes to the caller's Point do
     ''' not move the view until Settings is called again.
