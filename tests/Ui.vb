@@ -1,0 +1,117 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helper: runs every test on one UI thread with its own message loop, starts the program's
+''' main window as Main does, drives pbDraw's own mouse events and answers the modal dialogs that
+''' the program opens.
+''' </summary>
+Friend Module Ui
+    Private host As Control
+    Private ReadOnly gate As New Object
+    Private WithEvents ticker As Timer
+
+    ''' <summary>Handlers for the next modal dialogs, in order; a dialog with none is cancelled.</summary>
+    Public ReadOnly Answers As New Queue(Of Action(Of Form))
+    ''' <summary>"caption: text" of each modal dialog seen since the last Open.</summary>
+    Public ReadOnly Dialogs As New List(Of String)
+
+    Public Sub Run(ByVal action As Action)
+        SyncLock gate
+            If host Is Nothing Then
+                Dim ready As New Threading.ManualResetEvent(False)
+                Dim thread As New Threading.Thread(
+                    Sub()
+                        host = New Control()
+                        host.CreateControl()
+                        ticker = New Timer()
+                        ticker.Interval = 50
+                        ticker.Start()
+                        ready.Set()
+                        Application.Run()
+                    End Sub)
+                thread.IsBackground = True
+                thread.SetApartmentState(Threading.ApartmentState.STA)
+                thread.Start()
+                ready.WaitOne()
+            End If
+        End SyncLock
+        host.Invoke(action)
+    End Sub
+
+    ''' <summary>
+    ''' A fresh main window, shown as Main shows it, started in a new folder whose SympleArt.win
+    ''' holds key (no file when key is Nothing).
+    ''' </summary>
+    Public Function Open(Optional ByVal key As String = "WRONG-KEY-0000") As Form1
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "SympleArtTest" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        If key IsNot Nothing Then IO.File.WriteAllText(IO.Path.Combine(folder, "SympleArt.win"), key & vbCrLf)
+        IO.Directory.SetCurrentDirectory(folder)
+        Global.SympleArt.My.Forms.Form1 = Nothing
+        Dialogs.Clear()
+        Global.SympleArt.My.Forms.SplashScreen1.Show()
+        Global.SympleArt.My.Forms.Form1.Show()
+        Application.DoEvents()
+        Return Global.SympleArt.My.Forms.Form1
+    End Function
+
+    Public Function Field(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Public Function Canvas(ByVal form As Form1) As Bitmap
+        Return DirectCast(Field(form, "bmp_canvas"), Bitmap)
+    End Function
+
+    ''' <summary>Raises control's own mouse event (Down, Move, Up) with the pointer at (x, y) over it.</summary>
+    Public Sub Mouse(ByVal control As Control, ByVal name As String, ByVal button As MouseButtons, ByVal x As Integer, ByVal y As Integer)
+        Cursor.Position = control.PointToScreen(New Point(x, y))
+        Raise(control, "OnMouse" & name, New MouseEventArgs(button, 1, x, y, 0))
+    End Sub
+
+    Public Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {e})
+    End Sub
+
+    ''' <summary>Presses button on pbDraw at the first point, moves through the rest and releases at the last.</summary>
+    Public Sub Drag(ByVal form As Form1, ByVal button As MouseButtons, ByVal ParamArray points() As Point)
+        Mouse(form.pbDraw, "Down", button, points(0).X, points(0).Y)
+        For Each p As Point In points.Skip(1)
+            Mouse(form.pbDraw, "Move", button, p.X, p.Y)
+        Next
+        Dim last As Point = points(points.Length - 1)
+        Mouse(form.pbDraw, "Up", button, last.X, last.Y)
+    End Sub
+
+    ''' <summary>A left or right press and release of a palette button's picture box.</summary>
+    Public Sub Click(ByVal box As Control, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Mouse(box, "Down", button, 5, 5)
+        Mouse(box, "Up", button, 5, 5)
+    End Sub
+
+    ''' <summary>Clicks the button of dialog whose text is text (ignoring the access-key &amp;).</summary>
+    Public Sub Press(ByVal dialog As Control, ByVal text As String)
+        For Each c As Control In dialog.Controls
+            If TypeOf c Is System.Windows.Forms.Button AndAlso c.Text.Replace("&", "") = text Then
+                DirectCast(c, System.Windows.Forms.Button).PerformClick()
+                Return
+            End If
+            Press(c, text)
+        Next
+    End Sub
+
+    Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If dialog.Modal AndAlso dialog.Tag Is Nothing Then
+                dialog.Tag = "seen"
+                Dim body As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dialogs.Add(dialog.Text & ": " & If(body Is Nothing, "", CStr(body.GetValue(dialog))))
+                If Answers.Count > 0 Then
+                    Answers.Dequeue()(dialog)
+                Else
+                    dialog.DialogResult = DialogResult.Cancel
+                End If
+            End If
+        Next
+    End Sub
+End Module
