@@ -515,11 +515,10 @@ Public Class Brush
 
     ''Creates correct draw point
     Private Sub CreateDrawPoint(ByRef pnt As Point)
-        ' Integer = Double / 2 rounds to even here instead of truncating. Size 3 gives 1.5, which
-        ' rounds to 2; size 5 gives 2.5, which also rounds to 2. Both stamps therefore start 2
-        ' pixels left of and above pnt.
-        Dim sizing_x As Integer = Me.size.X / 2
-        Dim sizing_y As Integer = Me.size.Y / 2
+        ' Integer division keeps an odd stamp centred on pnt: size 3 starts 1 pixel and size 5
+        ' 2 pixels left of and above pnt, so the mirror copies land as exact mirror images.
+        Dim sizing_x As Integer = Me.size.X \ 2
+        Dim sizing_y As Integer = Me.size.Y \ 2
         Me.pnt_draw.X = pnt.X - sizing_x
         Me.pnt_draw.Y = pnt.Y - sizing_y
     End Sub
