@@ -100,6 +100,26 @@ Friend Module Ui
         Next
     End Sub
 
+    ''' <summary>Bounding box of the pixels in area of bmp that are not white; Empty when there are none.</summary>
+    Public Function Ink(ByVal bmp As Bitmap, ByVal area As Rectangle) As Rectangle
+        Dim found As Rectangle = Rectangle.Empty
+        For x As Integer = area.Left To area.Right - 1
+            For y As Integer = area.Top To area.Bottom - 1
+                If bmp.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then
+                    found = If(found.IsEmpty, New Rectangle(x, y, 1, 1), Rectangle.Union(found, New Rectangle(x, y, 1, 1)))
+                End If
+            Next
+        Next
+        Return found
+    End Function
+
+    ''' <summary>The main window outside the demo, as a test of a tool the demo refuses sets it.</summary>
+    Public Function OpenFull() As Form1
+        Dim form As Form1 = Open()
+        form.isDemo = False
+        Return form
+    End Function
+
     Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If dialog.Modal AndAlso dialog.Tag Is Nothing Then
