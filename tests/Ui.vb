@@ -117,6 +117,10 @@ Friend Module Ui
     Public Function OpenFull() As Form1
         Dim form As Form1 = Open()
         form.isDemo = False
+        For Each item As ToolStripMenuItem In {form.mnuFileOpen, form.mnuEditCut, form.mnuEditCopy, form.mnuEditPaste,
+                                               form.mnuEditDelete, form.mnuEditSelectAll, form.mnuOptionsSelectionTransparency}
+            item.Enabled = True
+        Next
         Return form
     End Function
 
