@@ -154,14 +154,14 @@ Partial Public Class Form1
         openFileDialog.InitialDirectory = lastOpenedDirectory
 
         If openFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ' Dispose of Canvas image
-            bmp.Dispose()
             open = True
             GetDirectory(openFileDialog.FileName, lastOpenedDirectory)
 
             Try
                 ' Load the image from the chosen file
                 tempBmp = New Bitmap(openFileDialog.FileName)
+                ' Dispose of Canvas image, once the file has loaded, so a failed load keeps it
+                bmp.Dispose()
 
                 wdt = tempBmp.Width
                 hgt = tempBmp.Height
