@@ -9,6 +9,7 @@ Friend Module Ui
     Private host As Control
     Private ReadOnly gate As New Object
     Private WithEvents ticker As Timer
+    Private ReadOnly answered As New List(Of Form)
 
     ''' <summary>Handlers for the next modal dialogs, in order; a dialog with none is cancelled.</summary>
     Public ReadOnly Answers As New Queue(Of Action(Of Form))
@@ -70,7 +71,7 @@ Friend Module Ui
     End Sub
 
     Public Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {e})
+        control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(control, New Object() {e})
     End Sub
 
     ''' <summary>Presses button on pbDraw at the first point, moves through the rest and releases at the last.</summary>
@@ -124,17 +125,41 @@ Friend Module Ui
         Return form
     End Function
 
+    ''' <summary>Answers a Save As or Open dialog as a user does: file type, file name, then its button.</summary>
+    Public Sub FileDialog(ByVal dialog As Form, ByVal type As Integer, ByVal file As String, ByVal button As String)
+        Dim boxes As List(Of ComboBox) = dialog.Controls.OfType(Of ComboBox)().ToList()
+        boxes(0).SelectedIndex = type
+        boxes(1).Text = file
+        Press(dialog, button)
+    End Sub
+
+    ''' <summary>File > New through the New Project dialog: the typed size, or the default size when width is Nothing.</summary>
+    Public Sub NewCanvas(ByVal form As Form1, ByVal width As String, ByVal height As String)
+        Answers.Enqueue(Sub(d)
+                            Dim np As NewProject = DirectCast(d, NewProject)
+                            np.chkDefault.Checked = (width Is Nothing)
+                            If width IsNot Nothing Then
+                                np.txtWidth.Text = width
+                                Raise(np.txtWidth, "OnLostFocus", EventArgs.Empty)
+                                np.txtHeight.Text = height
+                                Raise(np.txtHeight, "OnLostFocus", EventArgs.Empty)
+                            End If
+                            np.btnOK.PerformClick()
+                        End Sub)
+        form.mnuFileNew.PerformClick()
+    End Sub
+
     Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
+        answered.RemoveAll(Function(d) Not d.Visible)
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If dialog.Modal AndAlso dialog.Tag Is Nothing Then
-                dialog.Tag = "seen"
+            If dialog.Modal AndAlso dialog.Visible AndAlso Not answered.Contains(dialog) Then
+                answered.Add(dialog)
                 Dim body As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Dialogs.Add(dialog.Text & ": " & If(body Is Nothing, "", CStr(body.GetValue(dialog))))
-                If Answers.Count > 0 Then
-                    Answers.Dequeue()(dialog)
-                Else
-                    dialog.DialogResult = DialogResult.Cancel
-                End If
+                ' Answered from the message loop, not inside Tick, so that a dialog the answer opens is
+                ' answered in turn.
+                Dim answer As Action(Of Form) = If(Answers.Count > 0, Answers.Dequeue(), Sub(d) d.DialogResult = DialogResult.Cancel)
+                host.BeginInvoke(answer, dialog)
             End If
         Next
     End Sub
