@@ -46,7 +46,7 @@ Friend Module Ui
     Public Function Open(Optional ByVal key As String = "WRONG-KEY-0000") As Form1
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "SympleArtTest" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
-        If key IsNot Nothing Then IO.File.WriteAllText(IO.Path.Combine(folder, "SympleArt.win"), key & vbCrLf)
+        If key IsNot Nothing Then IO.File.WriteAllText(IO.Path.Combine(folder, "SympleArt.win"), key)
         IO.Directory.SetCurrentDirectory(folder)
         Global.SympleArt.My.Forms.Form1 = Nothing
         Dialogs.Clear()
