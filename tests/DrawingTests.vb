@@ -142,12 +142,7 @@ Public Class DrawingTests
         Ui.Run(Sub()
                    Dim form As Form1 = Ui.Open()
                    Dim chosen As Color
-                   Ui.Answers.Enqueue(Sub(d)
-                                          Dim cell As Control = d.Controls.OfType(Of Control)().First(Function(c) c.GetType().Name = "BaseColorControl").Controls(20)
-                                          chosen = CType(Ui.Field(cell, "internalcolor"), Color)
-                                          Ui.Raise(cell, "OnClick", EventArgs.Empty)
-                                          Ui.Press(d, "OK")
-                                      End Sub)
+                   Ui.Answers.Enqueue(Sub(d) chosen = Ui.PickColour(d))
                    Ui.Click(form.pbLeftColor)
                    Assert.Equal(chosen.ToArgb(), CType(Ui.Field(form, "currentLeftColor"), Color).ToArgb())
                    Assert.Equal(chosen.ToArgb(), DirectCast(Ui.Field(Ui.Field(form, "btn_leftColor"), "bmp_draw"), Bitmap).GetPixel(15, 15).ToArgb())

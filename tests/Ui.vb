@@ -149,6 +149,14 @@ Friend Module Ui
         form.mnuFileNew.PerformClick()
     End Sub
 
+    ''' <summary>Picks a base colour cell of a colour dialog, presses OK and returns the colour.</summary>
+    Public Function PickColour(ByVal dialog As Form) As Color
+        Dim cell As Control = dialog.Controls.OfType(Of Control)().First(Function(c) c.GetType().Name = "BaseColorControl").Controls(20)
+        Raise(cell, "OnClick", EventArgs.Empty)
+        Press(dialog, "OK")
+        Return CType(Field(cell, "internalcolor"), Color)
+    End Function
+
     Private Sub ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
         answered.RemoveAll(Function(d) Not d.Visible)
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
