@@ -6,6 +6,13 @@ Public Class FileTests
         Return IO.Path.Combine(IO.Directory.CreateDirectory("files").FullName, name)
     End Function
 
+    ''' <summary>The colour of a pixel of the image saved in file, read without keeping the file open.</summary>
+    Private Shared Function SavedPixel(ByVal file As String, ByVal x As Integer, ByVal y As Integer) As Integer
+        Using saved As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(file)))
+            Return saved.GetPixel(x, y).ToArgb()
+        End Using
+    End Function
+
     <Fact>
     Public Sub NewWithDefaultSizeGivesA512CanvasInThePickedBackground()
         Ui.Run(Sub()
@@ -84,9 +91,7 @@ Public Class FileTests
                    Ui.Drag(form, MouseButtons.Left, New Point(100, 100), New Point(140, 100))
                    form.mnuFileSave.PerformClick()
                    Assert.Single(Ui.Dialogs)
-                   Using saved As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(file)))
-                       Assert.Equal(Black, saved.GetPixel(120, 100).ToArgb())
-                   End Using
+                   Assert.Equal(Black, SavedPixel(file, 120, 100))
                End Sub)
     End Sub
 
@@ -156,9 +161,7 @@ Public Class FileTests
                    Ui.Answers.Enqueue(Sub(d) Ui.Press(d, "Yes"))
                    form.mnuFileExit.PerformClick()
                    Assert.True(form.IsDisposed)
-                   Using saved As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(file)))
-                       Assert.Equal(Black, saved.GetPixel(120, 100).ToArgb())
-                   End Using
+                   Assert.Equal(Black, SavedPixel(file, 120, 100))
                End Sub)
     End Sub
 End Class
