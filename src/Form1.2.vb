@@ -71,8 +71,14 @@ Partial Public Class Form1
         'coordinates when the click event occured and then activates the draw_#.vb "Mouse
         'Down" function which is a subsequent part of our BitmapEditor project.
 
+        'Mono lists every button held in e.Button, so only the one Mouse does not hold yet is
+        'dispatched; on Windows e.Button is that single button already.
+        Dim mouseButton As MouseButtons = e.Button
+        If mouse.Get_left_down Then mouseButton = mouseButton And Not System.Windows.Forms.MouseButtons.Left
+        If mouse.Get_right_down Then mouseButton = mouseButton And Not System.Windows.Forms.MouseButtons.Right
+
         'LeftMouseButton Click---------------------------------------------------
-        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+        If mouseButton = System.Windows.Forms.MouseButtons.Left Then
             ' In demo mode only the pencil may draw. Any other tool shows the demo message in
             ' place of starting a stroke, and the right button below follows the same rule. Both
             ' sides of And are always evaluated.
@@ -96,7 +102,7 @@ Partial Public Class Form1
             End If
 
             'RightMouseButton Click-------------------------------------
-        ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
+        ElseIf mouseButton = System.Windows.Forms.MouseButtons.Right Then
             If isDemo And currentTool <> GlobalClass.TOOL.PENCIL Then
                 Run_DemoMessage()
             Else
@@ -146,8 +152,10 @@ Partial Public Class Form1
         'This Event procedure will find out which type of mouse button was clicked and 
         'go to to the next two levels of deciding actions to be processed for the 
         'mouse-UP event.
+        'The button released is the one in e.Button that is no longer held (Mono lists them all).
+        Dim mouseButton As MouseButtons = e.Button And Not Control.MouseButtons
         'LeftMouseButton Up
-        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+        If mouseButton = System.Windows.Forms.MouseButtons.Left Then
             'SIMPLE DRAW IN EFFECT IF CHECKED
             If simpleDraw = True Then
                 Run_SimpleDrawLeftMouseBtnReleaseProcedure()
@@ -159,7 +167,7 @@ Partial Public Class Form1
 
             End If
             'RightMouseButton Up-------------------------------
-        ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
+        ElseIf mouseButton = System.Windows.Forms.MouseButtons.Right Then
             'SIMPLE DRAW IN EFFECT IF CHECKED
             If simpleDraw = True Then
                 Run_SimpleDrawRightMouseBtnReleaseProcedure()

@@ -196,12 +196,16 @@ Public Class DrawingTests
                    Dim form As Form1 = Ui.Open()
                    Ui.Mouse(form.pbDraw, "Down", MouseButtons.Left, 100, 100)
                    Ui.Mouse(form.pbDraw, "Move", MouseButtons.Left, 140, 100)
-                   Ui.Mouse(form.pbDraw, "Down", MouseButtons.Right, 140, 100)
-                   Ui.Mouse(form.pbDraw, "Move", MouseButtons.Left, 140, 140)
-                   Ui.Mouse(form.pbDraw, "Up", MouseButtons.Right, 140, 140)
+                   ' Mono lists every button held, so the second press comes as Left Or Right.
+                   Ui.Mouse(form.pbDraw, "Down", MouseButtons.Left Or MouseButtons.Right, 140, 100)
+                   Ui.Mouse(form.pbDraw, "Move", MouseButtons.Left Or MouseButtons.Right, 140, 140)
                    Ui.Mouse(form.pbDraw, "Up", MouseButtons.Left, 140, 140)
+                   Ui.Mouse(form.pbDraw, "Up", MouseButtons.Right, 140, 140)
+                   Ui.Mouse(form.pbDraw, "Move", MouseButtons.None, 180, 140)
                    Assert.True(Ui.Ink(Ui.Canvas(form), New Rectangle(0, 0, 512, 512)).IsEmpty)
                    Assert.True(Ui.Ink(DirectCast(form.pbDraw.Image, Bitmap), New Rectangle(0, 0, 512, 512)).IsEmpty)
+                   Ui.Drag(form, MouseButtons.Left, New Point(100, 300), New Point(140, 300))
+                   Assert.Equal(Black, Ui.Canvas(form).GetPixel(120, 300).ToArgb())
                End Sub)
     End Sub
 End Class
