@@ -643,7 +643,7 @@ Partial Public Class Form1
                             Environment.NewLine, "need for repetitive copying and pasting to get the", _
                             Environment.NewLine, "desired effect. Symple Art files can be used with", _
                             Environment.NewLine, "Photoshop, The GIMP and other graphics applications", _
-                            Environment.NewLine, "compatible with BMP, JPF, GIF, TIF and PNG formats."}
+                            Environment.NewLine, "compatible with BMP, JPG, GIF, TIF and PNG formats."}
 
         Dim DemoSuffix As String = ""
         If SympleArt_Demo = True Then DemoSuffix = "DEMO"

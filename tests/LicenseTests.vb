@@ -71,6 +71,7 @@ Public Class LicenseTests
                    Assert.EndsWith("Unable to find the User's Guide", Ui.Dialogs(3))
                    Assert.Contains("SINGLE USER LICENSE AGREEMENT", Ui.Dialogs(4))
                    Assert.StartsWith("ABOUT --- Symple Art v1.0 :", Ui.Dialogs(5))
+                   Assert.Contains("BMP, JPG, GIF, TIF and PNG formats.", Ui.Dialogs(5))
                End Sub)
     End Sub
 End Class
