@@ -697,6 +697,7 @@ Public Class Selectbox
 
     Public Sub FlipHorizontal()
         FlipHorizontal(bmp_selection)
+        If selectionAvailable Then selectionNeedsSaved = True
         Select Case currentSplit
             Case GlobalClass.SPLIT.NONE
             Case GlobalClass.SPLIT.X
@@ -715,6 +716,7 @@ Public Class Selectbox
 
     Public Sub FlipVertical()
         FlipVertical(bmp_selection)
+        If selectionAvailable Then selectionNeedsSaved = True
         Select Case currentSplit
             Case GlobalClass.SPLIT.NONE
             Case GlobalClass.SPLIT.X
@@ -774,6 +776,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        selectionNeedsSaved = True
         ' These offsets keep the centre fixed when width and height swap. For a 6×2 selection, x
         ' moves +2 and y -2. "/" gives a Double that is rounded to even on assignment, so 5×2
         ' gives +2 and -2.

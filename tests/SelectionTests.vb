@@ -14,6 +14,15 @@ Public Class SelectionTests
         Return form
     End Function
 
+    ''' <summary>The dot's box (100,100)-(109,104) selected, with transparency on when asked, then the selection command.</summary>
+    Private Shared Function SelectDotAndRun(ByVal command As Integer, Optional ByVal transparent As Boolean = False) As Form1
+        Dim form As Form1 = OpenWithDot()
+        If transparent Then form.mnuOptionsSelectionTransparency.PerformClick()
+        Ui.Drag(form, MouseButtons.Left, New Point(100, 100), New Point(109, 104), New Point(109, 104))
+        form.Run_SelectboxCommandEvent(command)
+        Return form
+    End Function
+
     <Fact>
     Public Sub DragSelectsDragInsideMovesAndToolSwitchStampsIt()
         Ui.Run(Sub()
@@ -40,9 +49,7 @@ Public Class SelectionTests
     <InlineData(7, "100,100;411,100;100,411;411,411", "")>
     Public Sub SelectionCommandsChangeTheSelectionAndItsMirrorCopies(ByVal command As Integer, ByVal black As String, ByVal white As String)
         Ui.Run(Sub()
-                   Dim form As Form1 = OpenWithDot()
-                   Ui.Drag(form, MouseButtons.Left, New Point(100, 100), New Point(109, 104), New Point(109, 104))
-                   form.Run_SelectboxCommandEvent(command)
+                   Dim form As Form1 = SelectDotAndRun(command)
                    Ui.Click(form.pbToolPencil)
                    Dim canvas As Bitmap = Ui.Canvas(form)
                    For Each p As String In black.Split(";"c)
@@ -51,6 +58,23 @@ Public Class SelectionTests
                    For Each p As String In white.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
                        Assert.False(IsBlack(canvas, CInt(p.Split(","c)(0)), CInt(p.Split(","c)(1))), "white at " & p)
                    Next
+               End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(0, 100, 104)>
+    <InlineData(1, 109, 100)>
+    <InlineData(2, 102, 107)>
+    Public Sub FlipAndRotateAreUndoneAndRedone(ByVal command As Integer, ByVal x As Integer, ByVal y As Integer)
+        Ui.Run(Sub()
+                   Dim form As Form1 = SelectDotAndRun(command)
+                   Ui.Click(form.pbToolPencil)
+                   form.mnuEditUndo.PerformClick()
+                   Assert.True(IsBlack(Ui.Canvas(form), 100, 100))
+                   Assert.False(IsBlack(Ui.Canvas(form), x, y))
+                   form.mnuEditRedo.PerformClick()
+                   Assert.False(IsBlack(Ui.Canvas(form), 100, 100))
+                   Assert.True(IsBlack(Ui.Canvas(form), x, y))
                End Sub)
     End Sub
 
