@@ -697,6 +697,7 @@ Public Class Selectbox
 
     Public Sub FlipHorizontal()
         FlipHorizontal(bmp_selection)
+        FlipHorizontal(bmp_selection_copy)
         If selectionAvailable Then selectionNeedsSaved = True
         Select Case currentSplit
             Case GlobalClass.SPLIT.NONE
@@ -716,6 +717,7 @@ Public Class Selectbox
 
     Public Sub FlipVertical()
         FlipVertical(bmp_selection)
+        FlipVertical(bmp_selection_copy)
         If selectionAvailable Then selectionNeedsSaved = True
         Select Case currentSplit
             Case GlobalClass.SPLIT.NONE
@@ -776,6 +778,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        Rotate90c(bmp_selection_copy)
         selectionNeedsSaved = True
         ' These offsets keep the centre fixed when width and height swap. For a 6×2 selection, x
         ' moves +2 and y -2. "/" gives a Double that is rounded to even on assignment, so 5×2

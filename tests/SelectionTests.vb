@@ -79,6 +79,21 @@ Public Class SelectionTests
     End Sub
 
     <Theory>
+    <InlineData(0, 0, 4)>
+    <InlineData(1, 9, 0)>
+    <InlineData(2, 0, 9)>
+    Public Sub CopyAfterFlipOrRotateCopiesTheSelectionAsShown(ByVal command As Integer, ByVal x As Integer, ByVal y As Integer)
+        Ui.Run(Sub()
+                   Dim form As Form1 = SelectDotAndRun(command, True)
+                   form.mnuEditCopy.PerformClick()
+                   Dim copied As Bitmap = DirectCast(Clipboard.GetImage(), Bitmap)
+                   Assert.True(IsBlack(copied, x, y))
+                   ' The copy keeps the right colour that transparency keys out of the shown selection.
+                   Assert.Equal(Color.White.ToArgb(), copied.GetPixel(0, 0).ToArgb())
+               End Sub)
+    End Sub
+
+    <Theory>
     <InlineData(True)>
     <InlineData(False)>
     Public Sub TransparencyLetsTheCanvasShowThroughTheRightColour(ByVal transparent As Boolean)
