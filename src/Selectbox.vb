@@ -1004,7 +1004,7 @@ Public Class Selectbox
         If Not selectionAvailable Then
             Exit Sub
         End If
-        needsRectangle = True
+        needsRectangle = Not pasted
         Clipboard.SetImage(bmp_selection_copy)
     End Sub
 

@@ -129,6 +129,8 @@ Public Class SelectionTests
                    Ui.Click(form.pbToolPencil)
                    form.mnuEditPaste.PerformClick()
                    Assert.Equal(GlobalClass.TOOL.SELECTBOX, Ui.Field(form, "currentTool"))
+                   ' A pasted selection has no hole, so copying it stamps no block at the last spot taken.
+                   form.mnuEditCopy.PerformClick()
                    Ui.Drag(form, MouseButtons.Left, New Point(2, 2), New Point(302, 302), New Point(302, 302))
                    Ui.Click(form.pbToolPencil)
                    Assert.True(IsBlack(Ui.Canvas(form), 100, 100))
