@@ -728,11 +728,6 @@ Public Class Shapebox
 
         With rect_save
             ur_draw.AddToRedo(bmp_save, New Point(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y))
-
-            ' Clipboard.SetImage needs an STA thread and throws if the clipboard is held
-            ' elsewhere. By this point the canvas commit and both history entries are already
-            ' done.
-            Clipboard.SetImage(bmp_save)
         End With
     End Sub
 #End Region

@@ -101,12 +101,15 @@ Public Class DrawingTests
                    Ui.Click({form.pbOptionShapeboxTriangle, form.pbOptionShapeboxRectangle, form.pbOptionShapeboxDiamond,
                              form.pbOptionShapeboxLine, form.pbOptionShapeboxCircle, form.pbOptionShapeboxStar}(shape))
                    Assert.Equal(32 * shape, CType(Ui.Field(Ui.Field(form, "btn_toolShapebox"), "pos_npout"), Point).X)
+                   Dim clipped As Image = Clipboard.GetImage()
                    Ui.Mouse(form.pbDraw, "Down", MouseButtons.Left, 100, 100)
                    Ui.Mouse(form.pbDraw, "Move", MouseButtons.Left, 150, 140)
                    Ui.Mouse(form.pbDraw, "Move", MouseButtons.Left, 150, 140)
                    Assert.Equal(Black, DirectCast(form.pbDraw.Image, Bitmap).GetPixel(x, y).ToArgb())
                    Assert.Equal(White, Ui.Canvas(form).GetPixel(x, y).ToArgb())
                    Ui.Mouse(form.pbDraw, "Up", MouseButtons.Left, 150, 140)
+                   ' Drawing a shape leaves the clipboard as it was.
+                   Assert.Same(clipped, Clipboard.GetImage())
                    Dim canvas As Bitmap = Ui.Canvas(form)
                    Assert.Equal(Black, canvas.GetPixel(x, y).ToArgb())
                    Assert.False(Ui.Ink(canvas, New Rectangle(511 - x - 1, 511 - y - 1, 3, 3)).IsEmpty)
