@@ -176,6 +176,8 @@ Partial Public Class Form1
                 gfx = Graphics.FromImage(bmp)
                 gfx.Clear(new_backcolor)
                 Run_CopyBitmapToBitmap(tempBmp, bmp)
+                gfx.Dispose()
+                tempBmp.Dispose()
 
             Catch ex As Exception
                 ' Any load error is reported to the user and makes the function return False.
