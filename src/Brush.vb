@@ -431,6 +431,7 @@ Public Class Brush
         ' The line is drawn between the raw points, while the end circles are positioned through
         ' CreateDrawPoint, so the circles sit on the line ends.
         Me.gfx_draw.DrawLine(brush, line.off, line.pos)
+        brush.Dispose()
         Me.pb_draw.Image = Me.bmp_draw
     End Sub
 

@@ -109,7 +109,9 @@ Public Class ColorButton
 
 
         gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Dim brush_swatch As New SolidBrush(btn_color)
+        gfx_draw.FillRectangle(brush_swatch, 7, 7, 18, 18)
+        brush_swatch.Dispose()
         pb_draw.Image = bmp_draw
     End Sub
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
@@ -117,7 +119,9 @@ Public Class ColorButton
         Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
 
         gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Dim brush_swatch As New SolidBrush(btn_color)
+        gfx_draw.FillRectangle(brush_swatch, 7, 7, 18, 18)
+        brush_swatch.Dispose()
         pb_draw.Image = bmp_draw
     End Sub
 

@@ -775,6 +775,7 @@ Partial Public Class Form1
         Dim rect_src As New Rectangle(0, 0, x, y)
         Dim rect_dest As New Rectangle(0, 0, x, y)
         gr_dest.DrawImage(bmp_src, rect_dest, rect_src, GraphicsUnit.Pixel)
+        gr_dest.Dispose()
     End Sub
     Private Sub Run_CopyBitmapToBitmap(ByRef bmp_src As Bitmap, ByRef bmp_dest As Bitmap, ByVal rect_src As Rectangle, ByVal rect_dest As Rectangle)
         Dim g As Graphics = Graphics.FromImage(bmp_dest)
@@ -791,6 +792,7 @@ Partial Public Class Form1
         bmp_canvas = New Bitmap(new_size.X, new_size.Y)
         Dim g As Graphics = Graphics.FromImage(bmp_canvas)
         g.Clear(new_backcolor)
+        g.Dispose()
         Run_CopyBitmapToBitmap(bmp_canvas, bmp_draw)
         pbDraw.Image = bmp_draw
         ' A scroll bar only reaches Maximum - LargeChange + 1, so LargeChange - 1 is added to let

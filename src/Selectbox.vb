@@ -196,12 +196,14 @@ Public Class Selectbox
         Dim rect_temp As Rectangle = New Rectangle(0, 0, bmp_draw.Width, bmp_draw.Height)
         gfx_temp.DrawImage(bmp_draw, rect_temp, rect_temp, GraphicsUnit.Pixel)
         gfx_temp.DrawImage(bmp_rectangle, rect_rectangle)
+        gfx_temp.Dispose()
     End Sub
 
     Private Sub ClearDumby()
         Dim gfx_temp As Graphics
         gfx_temp = Graphics.FromImage(dumby_draw)
         gfx_temp.Clear(secondaryColor)
+        gfx_temp.Dispose()
     End Sub
 
     ''' <summary>
@@ -214,6 +216,7 @@ Public Class Selectbox
         Dim rect_temp As Rectangle = New Rectangle(offset_draw.X, offset_draw.Y, bmp_draw.Width, bmp_draw.Height)
         rect_save = New Rectangle(0, 0, bmp_draw.Width, bmp_draw.Height)
         gfx.DrawImage(bmp_canvas, rect_save, rect_temp, GraphicsUnit.Pixel)
+        gfx.Dispose()
     End Sub
 
     Private Sub DumbyDraw()
@@ -352,6 +355,7 @@ Public Class Selectbox
         bmp_rectangle = New Bitmap(rect_selection.Width, rect_selection.Height)
         Dim gfx_temp As Graphics = Graphics.FromImage(bmp_rectangle)
         gfx_temp.Clear(secondaryColor)
+        gfx_temp.Dispose()
     End Sub
 
     Private Sub CreateCover()
@@ -360,6 +364,7 @@ Public Class Selectbox
         bmp_cover = New Bitmap(rect_selection.Width, rect_selection.Height)
         Dim gfx_temp As Graphics = Graphics.FromImage(bmp_cover)
         gfx_temp.Clear(secondaryColor)
+        gfx_temp.Dispose()
     End Sub
 
     Private Sub CoverDraw()
@@ -537,6 +542,7 @@ Public Class Selectbox
         Dim rect_from As Rectangle = New Rectangle(offset_draw.X + rect_selection.X, offset_draw.Y + rect_selection.Y, bmp_selection.Width, bmp_selection.Height)
         Dim rect_to As Rectangle = New Rectangle(0, 0, bmp_selection.Width, bmp_selection.Height)
         gfx.DrawImage(bmp_canvas, rect_to, rect_from, GraphicsUnit.Pixel)
+        gfx.Dispose()
         MakeSelectionTransparent()
         selectionAvailable = True
     End Sub
@@ -689,6 +695,7 @@ Public Class Selectbox
         Dim pen_background As Pen = New Pen(Color.White)
         gfx_draw.DrawRectangle(pen_background, rect_selectionBox)
         gfx_draw.DrawRectangle(pen_draw, rect_selectionBox)
+        pen_background.Dispose()
     End Sub
 
     Private Sub RefreshDraw()
@@ -778,6 +785,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        bmp_temp.Dispose()
         Rotate90c(bmp_selection_copy)
         selectionNeedsSaved = True
         ' These offsets keep the centre fixed when width and height swap. For a 6×2 selection, x
@@ -838,6 +846,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        bmp_temp.Dispose()
     End Sub
 
     ''' <summary>
@@ -879,6 +888,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        bmp_temp.Dispose()
     End Sub
 
     ''' <summary>
@@ -938,6 +948,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        bmp_temp.Dispose()
     End Sub
 
     Private Sub FlipVertical(ByRef bmp As Bitmap)
@@ -971,6 +982,7 @@ Public Class Selectbox
             Next
         Next
         gfx.Dispose()
+        bmp_temp.Dispose()
     End Sub
 
     ''' <summary>

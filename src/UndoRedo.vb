@@ -363,6 +363,8 @@ Public Class UndoRedo
         ' to start a new chain && start with an empty UndoRedo.
         Me.ClearUpperStack()
         Me.ClearUrStack()
+        If Not Me.emptyUndoDIS Then Me.currentDoubleIS.FirstDispose()
+        If Not Me.emptyRedoDIS Then Me.currentDoubleIS.SecondDispose()
         Me.ClearDIS()
     End Sub
 End Class
