@@ -5,7 +5,7 @@ Imports System.Globalization
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'See the GlobalForm1.vb module for shared global-variables
+    'See Form1.vb for shared global-variables
 
     '--------------------------------------------------------------------------------
 
@@ -27,7 +27,7 @@ Partial Public Class Form1
     '--------------------------------------------------------------------------------
 
     'Here we join some Event procedure handlers back to existing Sub procedures 
-    'already present in the Form01.Designer.vb and other files which were split from 
+    'already present in the Form1.Designer.vb and other files which were split from 
     'this current file.  That is, here we link our programmed WithEvents events to our 
     'Sub procedures located in other part files.
 
