@@ -594,15 +594,11 @@ Public Class Brush
         Dim step_size As Double = 0
         Dim step_done As Double = 0
         Dim tempint As Integer = 0
-        Dim tempkarget As Integer = 0
+        Dim temptarget As Integer = 0
         Dim ticks As Integer = 0
         Dim pnt As Point = New Point(0, 0)
         Dim slope As Point = New Point(0, 0)
-        Dim KING As GlobalClass.KING = GlobalClass.KING.X
-
-        step_size = 0
-        tempint = 0
-        step_done = 0
+        Dim axis As GlobalClass.AXIS = GlobalClass.AXIS.X
 
         '' Get slope and buffer
         Call Me.GetSlope(line, slope)
@@ -611,37 +607,37 @@ Public Class Brush
         ' Equal magnitudes fall through to Y as the major axis. A zero-length line also goes to Y;
         ' its loop runs 1 To 0, so only line.off is added.
         If GetAbsVal(slope.X) > GetAbsVal(slope.Y) Then
-            KING = GlobalClass.KING.X
-            tempkarget = slope.Y
+            axis = GlobalClass.AXIS.X
+            temptarget = slope.Y
         Else
-            KING = GlobalClass.KING.Y
-            tempkarget = slope.X
+            axis = GlobalClass.AXIS.Y
+            temptarget = slope.X
         End If
 
-        ''in case tempkarget is negative, make it positive
-        If tempkarget < 0 Then
-            tempkarget = tempkarget * -1
+        ''in case temptarget is negative, make it positive
+        If temptarget < 0 Then
+            temptarget = temptarget * -1
         End If
 
 
-        Select Case KING
-            Case GlobalClass.KING.X
+        Select Case axis
+            Case GlobalClass.AXIS.X
                 pnt.X = line.off.X
                 pnt.Y = line.off.Y
                 points.Add(pnt)
                 step_done = step_done + step_size
                 ' Steps one pixel along the major axis and lifts the minor axis by one tick
-                ' whenever idx reaches the ceiling of step_done, stopping at tempkarget ticks. For
+                ' whenever idx reaches the ceiling of step_done, stopping at temptarget ticks. For
                 ' (0,0)->(10,3) with step 2.5, ticks happen at idx 3, 5 and 8, so y runs
                 ' 0,0,0,1,1,2,2,2,3,3,3 and the last point lands on (10,3).
-                For idx As Object = 1 To GetAbsVal(slope.X) Step 1
+                For idx As Integer = 1 To GetAbsVal(slope.X) Step 1
                     If slope.X < 0 Then
                         pnt.X = line.off.X - idx
                     Else
                         pnt.X = line.off.X + idx
                     End If
                     tempint = RoundUp(step_done)
-                    If idx >= tempint And ticks < tempkarget Then
+                    If idx >= tempint And ticks < temptarget Then
                         ticks = ticks + 1
                         step_done = step_done + step_size
                     End If
@@ -653,19 +649,19 @@ Public Class Brush
                     points.Add(pnt)
                 Next
 
-            Case GlobalClass.KING.Y
+            Case GlobalClass.AXIS.Y
                 pnt.X = line.off.X
                 pnt.Y = line.off.Y
                 points.Add(pnt)
                 step_done = step_done + step_size
-                For idx As Object = 1 To GetAbsVal(slope.Y) Step 1
+                For idx As Integer = 1 To GetAbsVal(slope.Y) Step 1
                     If slope.Y < 0 Then
                         pnt.Y = line.off.Y - idx
                     Else
                         pnt.Y = line.off.Y + idx
                     End If
                     tempint = RoundUp(step_done)
-                    If idx >= tempint And ticks < tempkarget Then
+                    If idx >= tempint And ticks < temptarget Then
                         ticks = ticks + 1
                         step_done = step_done + step_size
                     End If

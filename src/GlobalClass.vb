@@ -41,7 +41,7 @@ Public Class GlobalClass
 
     '----- X,Y value ----- 
     'Obtained from Enumerable for Array
-    Public Enum KING As Integer ' Index X or Y
+    Public Enum AXIS As Integer ' Index X or Y
         ''' <summary>
         ''' Array index for the X and Y parts of a coordinate pair.
         ''' </summary>
