@@ -175,7 +175,7 @@ Partial Public Class Form1
 
         'Send a Bitmap containing the button images to the button.
         btn_leftColor.Setup( _
-            0, _
+            GlobalClass.ORIENTATION.LEFT, _
             New ColorButton.Send(AddressOf Run_ColorChangeEvent), _
             bmp_colors, _
             pbLeftColor, _
@@ -189,11 +189,11 @@ Partial Public Class Form1
         ' times the picture box width and y is the row times its height. For a 32 by 32 box,
         ' column 3 row 2 starts at (96, 64). The offsets come from each picture box's own size, so
         ' a picture box must stay the same size as the cells in its strip. The two colour buttons
-        ' share Run_ColorChangeEvent and the same cells of bmp_colors. The first argument, 0 for
-        ' left and 1 for right, is what sets them apart, and the last argument carries that side's
+        ' share Run_ColorChangeEvent and the same cells of bmp_colors. The first argument, LEFT
+        ' or RIGHT, is what sets them apart, and the last argument carries that side's
         ' current colour.
         btn_rightColor.Setup( _
-            1, _
+            GlobalClass.ORIENTATION.RIGHT, _
             New ColorButton.Send(AddressOf Run_ColorChangeEvent), _
             bmp_colors, _
             pbRightColor, _
@@ -215,11 +215,11 @@ Partial Public Class Form1
             New Point(0, pbLinesize.Height * 1), _
             False)
         ' The selection actions are plain buttons with no group collection. All seven share
-        ' Run_SelectboxCommandEvent, so each one passes its own number as the first argument.
+        ' Run_SelectboxCommandEvent, so each one passes its own command as the first argument.
         ' Their cells take columns 0 to 6, so bmp_selectboxActions must be at least seven button
         ' widths wide.
         btn_optionSelectboxFlipVert.Setup( _
-            0, _
+            GlobalClass.SELECTBOXCOMMAND.FLIPVERT, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxFlipVert, _
@@ -229,7 +229,7 @@ Partial Public Class Form1
             New Point(0, pbOptionSelectboxFlipVert.Height * 1), _
             False)
         btn_optionSelectboxFlipHori.Setup( _
-            1, _
+            GlobalClass.SELECTBOXCOMMAND.FLIPHORI, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxFlipHori, _
@@ -239,7 +239,7 @@ Partial Public Class Form1
             New Point(pbOptionSelectboxFlipHori.Width * 1, pbOptionSelectboxFlipHori.Height * 1), _
             False)
         btn_optionSelectboxRotate90c.Setup( _
-            2, _
+            GlobalClass.SELECTBOXCOMMAND.ROTATE90C, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxRotate90c, _
@@ -248,10 +248,10 @@ Partial Public Class Form1
             New Point(pbOptionSelectboxRotate90c.Width * 2, pbOptionSelectboxRotate90c.Height * 1), _
             New Point(pbOptionSelectboxRotate90c.Width * 2, pbOptionSelectboxRotate90c.Height * 1), _
             False)
-        ' From here on the first argument is one more than the column. SplitY passes 4 and draws
-        ' from column 3, and SplitAll passes 7 and draws from column 6. No action button passes 3.
+        ' From here on the command's value is one more than the column. SPLITY (4) draws from
+        ' column 3, and SPLITALL (7) draws from column 6. No action button passes ROTATE90 (3).
         btn_optionSelectboxSplitY.Setup( _
-            4, _
+            GlobalClass.SELECTBOXCOMMAND.SPLITY, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxSplitY, _
@@ -261,7 +261,7 @@ Partial Public Class Form1
             New Point(pbOptionSelectboxSplitY.Width * 3, pbOptionSelectboxSplitY.Height * 1), _
             False)
         btn_optionSelectboxSplitX.Setup( _
-            5, _
+            GlobalClass.SELECTBOXCOMMAND.SPLITX, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxSplitX, _
@@ -271,7 +271,7 @@ Partial Public Class Form1
             New Point(pbOptionSelectboxSplitX.Width * 4, pbOptionSelectboxSplitX.Height * 1), _
             False)
         btn_optionSelectboxSplitXY.Setup( _
-            6, _
+            GlobalClass.SELECTBOXCOMMAND.SPLITXY, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxSplitXY, _
@@ -281,7 +281,7 @@ Partial Public Class Form1
             New Point(pbOptionSelectboxSplitXY.Width * 5, pbOptionSelectboxSplitXY.Height * 1), _
             False)
         btn_optionSelectboxSplitAll.Setup( _
-            7, _
+            GlobalClass.SELECTBOXCOMMAND.SPLITALL, _
             New Button.Send(AddressOf Run_SelectboxCommandEvent), _
             bmp_selectboxActions, _
             pbOptionSelectboxSplitAll, _
@@ -339,9 +339,9 @@ Partial Public Class Form1
             False, _
             btn135)
         ' In the mode group True goes to btn_modeQuad, the last button, not to this first one. The
-        ' first argument equals the column, 0 to 3.
+        ' first argument's value equals the column, 0 to 3.
         btn_modeFree.Setup( _
-            0, _
+            GlobalClass.MMODE.FREE, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
             bmp_modes, _
             pbModeFree, _
@@ -352,7 +352,7 @@ Partial Public Class Form1
             False, _
             btnHoriVert)
         btn_modeVert.Setup( _
-            1, _
+            GlobalClass.MMODE.VERT, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
             bmp_modes, _
             pbModeVert, _
@@ -363,7 +363,7 @@ Partial Public Class Form1
             False, _
             btnFreeHori)
         btn_modeHori.Setup( _
-            2, _
+            GlobalClass.MMODE.HORI, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
             bmp_modes, _
             pbModeHori, _
@@ -374,7 +374,7 @@ Partial Public Class Form1
             False, _
             btnFreeVert)
         btn_modeQuad.Setup( _
-            3, _
+            GlobalClass.MMODE.QUAD, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
             bmp_modes, _
             pbModeQuad, _
@@ -386,7 +386,7 @@ Partial Public Class Form1
             btnFreeVertHori)
         ' In the tool group the pencil is the one button that passes True.
         btn_toolPencil.Setup( _
-            0, _
+            GlobalClass.TOOL.PENCIL, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
             bmp_tools, _
             pbToolPencil, _
@@ -397,7 +397,7 @@ Partial Public Class Form1
             True, _
             btnPencilSelectboxEyedropper)
         btn_toolBrush.Setup( _
-            1, _
+            GlobalClass.TOOL.BRUSH, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
             bmp_tools, _
             pbToolBrush, _
@@ -408,7 +408,7 @@ Partial Public Class Form1
             False, _
             btnBrushSelectboxEyedropper)
         btn_toolSelectbox.Setup( _
-            2, _
+            GlobalClass.TOOL.SELECTBOX, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
             bmp_tools, _
             pbToolSelectbox, _
@@ -420,9 +420,9 @@ Partial Public Class Form1
             btnPencilBrushEyedropper)
         ' The shapebox tool draws from bmp_shapeboxes column 0, which are the same cells as the
         ' triangle option, not from bmp_tools. As a result the tool strip is used only for columns
-        ' 0 to 3. The eyedropper passes 4 but draws from tools column 3.
+        ' 0 to 3. The eyedropper passes EYEDROPPER (4) but draws from tools column 3.
         btn_toolShapebox.Setup( _
-            3, _
+            GlobalClass.TOOL.SHAPEBOX, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
             bmp_shapeboxes, _
             pbToolShapebox, _
@@ -433,7 +433,7 @@ Partial Public Class Form1
             False, _
             btnPencilBrushSelectbox)
         btn_toolEyedropper.Setup( _
-            4, _
+            GlobalClass.TOOL.EYEDROPPER, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
             bmp_tools, _
             pbToolEyedropper, _
@@ -444,10 +444,10 @@ Partial Public Class Form1
             False, _
             btnPencilBrushSelectboxShapebox)
 
-        ' The shape options take columns 0 to 5 of bmp_shapeboxes, and the first argument equals
-        ' the column. The triangle is the one shape that passes True.
+        ' The shape options take columns 0 to 5 of bmp_shapeboxes, and the first argument's value
+        ' equals the column. The triangle is the one shape that passes True.
         btn_optionShapeboxTriangle.Setup( _
-            0, _
+            GlobalClass.SHAPE.TRIANGLE, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxTriangle, _
@@ -458,7 +458,7 @@ Partial Public Class Form1
             True, _
             rectDiamondLineCircleStar)
         btn_optionShapeboxRectangle.Setup( _
-            1, _
+            GlobalClass.SHAPE.RECTANGLE, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxRectangle, _
@@ -469,7 +469,7 @@ Partial Public Class Form1
             False, _
             trgDiamondLineCircleStar)
         btn_optionShapeboxDiamond.Setup( _
-            2, _
+            GlobalClass.SHAPE.DIAMOND, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxDiamond, _
@@ -480,7 +480,7 @@ Partial Public Class Form1
             False, _
             trgRectLineCircleStar)
         btn_optionShapeboxLine.Setup( _
-            3, _
+            GlobalClass.SHAPE.LINE, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxLine, _
@@ -491,7 +491,7 @@ Partial Public Class Form1
             False, _
             trgRectDiamondCircleStar)
         btn_optionShapeboxCircle.Setup( _
-            4, _
+            GlobalClass.SHAPE.CIRCLE, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxCircle, _
@@ -502,7 +502,7 @@ Partial Public Class Form1
             False, _
             trgRectDiamondLineStar)
         btn_optionShapeboxStar.Setup( _
-            5, _
+            GlobalClass.SHAPE.STAR, _
             New Button_Radio.Send(AddressOf Run_ShapeboxShapeChangeEvent), _
             bmp_shapeboxes, _
             pbOptionShapeboxStar, _
@@ -514,7 +514,7 @@ Partial Public Class Form1
             trgRectDiamondLineCircle)
         ' In the brush group the square is the one button that passes True.
         btn_optionBrushSquare.Setup( _
-            0, _
+            GlobalClass.BRUSHTYPE.SQUARE, _
             New Button_Radio.Send(AddressOf Run_BrushChangeEvent), _
             bmp_brushes, _
             pbOptionBrushSquare, _
@@ -525,7 +525,7 @@ Partial Public Class Form1
             True, _
             CircleVertHori)
         btn_optionBrushCircle.Setup( _
-            1, _
+            GlobalClass.BRUSHTYPE.CIRCLE, _
             New Button_Radio.Send(AddressOf Run_BrushChangeEvent), _
             bmp_brushes, _
             pbOptionBrushCircle, _
@@ -536,7 +536,7 @@ Partial Public Class Form1
             False, _
             SquareVertHori)
         btn_optionBrushChalkVert.Setup( _
-            3, _
+            GlobalClass.BRUSHTYPE.CHALKVERT, _
             New Button_Radio.Send(AddressOf Run_BrushChangeEvent), _
             bmp_brushes, _
             pbOptionBrushChalkHori, _
@@ -547,7 +547,7 @@ Partial Public Class Form1
             False, _
             SquareCircleHori)
         btn_optionBrushChalkHori.Setup( _
-            2, _
+            GlobalClass.BRUSHTYPE.CHALKHORI, _
             New Button_Radio.Send(AddressOf Run_BrushChangeEvent), _
             bmp_brushes, _
             pbOptionBrushChalkVert, _

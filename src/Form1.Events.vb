@@ -746,7 +746,7 @@ Partial Public Class Form1
 
         'Setup form widgets and controls
         lblMode.Size = New Point((pbModeFree.Width * 4) + (pbWidthDiff * 3), 13)
-        lblMode.Location = New Point(modePbHeightDiff, modePbTopMost + pbModeFree.Height + 10)
+        lblMode.Location = New Point(modePbHeightDiff, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
 
 
         pbLeftColor.Location = New Point(modePbLeftMost, colorPbTopMost)

@@ -573,7 +573,8 @@ Partial Public Class Form1
     End Sub
 #Region "buttonclick"
     ''' <summary>
-    ''' 0 sets the left colour and 1 the right. Cancelling the dialog leaves both colours unchanged.
+    ''' LEFT sets the left colour and RIGHT the right. Cancelling the dialog leaves both colours
+    ''' unchanged.
     ''' </summary>
     Public Sub Run_ColorChangeEvent(ByVal value As Integer)
         FormClick()
@@ -585,32 +586,31 @@ Partial Public Class Form1
             Exit Sub
         End If
         Select Case value
-            Case 0
+            Case GlobalClass.ORIENTATION.LEFT
                 Set_LeftColor(ncoor)
-            Case 1
+            Case GlobalClass.ORIENTATION.RIGHT
                 Set_RightColor(ncoor)
         End Select
     End Sub
     ''' <summary>
-    ''' In the demo, picking any mode other than 3 presses the quad button back and shows the demo
-    ''' message. currentMode and lblMode are left unchanged in the demo. Otherwise 0 is free, 1
-    ''' vertical, 2 horizontal and 3 quad.
+    ''' In the demo, picking any mode other than QUAD presses the quad button back and shows the
+    ''' demo message. currentMode and lblMode are left unchanged in the demo.
     ''' </summary>
     Public Sub Run_ModeChangeEvent(ByVal value As Integer)
         FormClick()
         If isDemo = True Then
-            If value <> 3 Then
+            If value <> GlobalClass.MMODE.QUAD Then
                 btn_modeQuad.PressButton()
                 Run_DemoMessage()
             End If
         Else
-            If value = 0 Then
+            If value = GlobalClass.MMODE.FREE Then
                 lblMode.Text = "Free Mode"
-            ElseIf value = 1 Then
+            ElseIf value = GlobalClass.MMODE.VERT Then
                 lblMode.Text = "Mode Mirror Vertical"
-            ElseIf value = 2 Then
+            ElseIf value = GlobalClass.MMODE.HORI Then
                 lblMode.Text = "Mode Mirror Horizontal"
-            ElseIf value = 3 Then
+            ElseIf value = GlobalClass.MMODE.QUAD Then
                 lblMode.Text = "Mode Mirror Quad"
             End If
             currentMode = value
@@ -669,24 +669,24 @@ Partial Public Class Form1
         currentShapeboxShape = value
     End Sub
     ''' <summary>
-    ''' Values 3 and anything outside 0 to 7 match no case and do nothing.
+    ''' ROTATE90 and any value that is no command match no case and do nothing.
     ''' </summary>
     Public Sub Run_SelectboxCommandEvent(ByVal value As Integer)
         FormClick()
         Select Case value
-            Case 0
+            Case GlobalClass.SELECTBOXCOMMAND.FLIPVERT
                 tool_selectbox.FlipVertical()
-            Case 1
+            Case GlobalClass.SELECTBOXCOMMAND.FLIPHORI
                 tool_selectbox.FlipHorizontal()
-            Case 2
+            Case GlobalClass.SELECTBOXCOMMAND.ROTATE90C
                 tool_selectbox.Rotate90c()
-            Case 4
+            Case GlobalClass.SELECTBOXCOMMAND.SPLITY
                 tool_selectbox.SplitY()
-            Case 5
+            Case GlobalClass.SELECTBOXCOMMAND.SPLITX
                 tool_selectbox.SplitX()
-            Case 6
+            Case GlobalClass.SELECTBOXCOMMAND.SPLITXY
                 tool_selectbox.SplitXY()
-            Case 7
+            Case GlobalClass.SELECTBOXCOMMAND.SPLITALL
                 tool_selectbox.SplitAll()
         End Select
     End Sub

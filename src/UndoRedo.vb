@@ -7,10 +7,6 @@ Public Class UndoRedo
     'Properties to track the undoable and redoable states:
     '
     Public Enum POSDIS
-        ''' <summary>
-        ''' UNDO is 0 and REDO is 1. Undo, Redo and DrawIS test these numbers directly, so
-        ''' reordering the members changes their behavior.
-        ''' </summary>
         [UNDO]
         [REDO]
     End Enum
@@ -58,10 +54,10 @@ Public Class UndoRedo
 
             ' In UNDO the chain steps down. In REDO the position only switches, so the current
             ' DIS's first image is drawn without popping anything.
-            Case 0
+            Case POSDIS.UNDO
                 Me.GoDownChain()
 
-            Case 1
+            Case POSDIS.REDO
                 Me.SwitchToUndo()
 
         End Select
@@ -74,10 +70,10 @@ Public Class UndoRedo
     Public Sub Redo()
         Select Case Me.positionDIS
 
-            Case 0
+            Case POSDIS.UNDO
                 Me.SwitchToRedo()
 
-            Case 1
+            Case POSDIS.REDO
                 Me.GoUpChain()
 
         End Select
@@ -162,10 +158,10 @@ Public Class UndoRedo
 
             Select Case Me.positionDIS
 
-                Case 0
+                Case POSDIS.UNDO
                     g.DrawImage(currentDoubleIS.FirstGetImage, currentDoubleIS.FirstGetSpot)
 
-                Case 1
+                Case POSDIS.REDO
                     g.DrawImage(currentDoubleIS.SecondGetImage, currentDoubleIS.SecondGetSpot)
 
             End Select
