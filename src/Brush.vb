@@ -415,7 +415,7 @@ Public Class Brush
     ''' </summary>
     Private Sub DrawCircle(ByRef line As Line)
         Dim rect As Rectangle = New Rectangle(0, 0, 0, 0)
-        Dim brush As Pen = New Pen(Me.brush_draw.Color, Me.size.X)
+        Dim pen_line As Pen = New Pen(Me.brush_draw.Color, Me.size.X)
 
         ''draw the circle points and line
         Me.CreateDrawPoint(line.off)
@@ -430,8 +430,8 @@ Public Class Brush
 
         ' The line is drawn between the raw points, while the end circles are positioned through
         ' CreateDrawPoint, so the circles sit on the line ends.
-        Me.gfx_draw.DrawLine(brush, line.off, line.pos)
-        brush.Dispose()
+        Me.gfx_draw.DrawLine(pen_line, line.off, line.pos)
+        pen_line.Dispose()
         Me.pb_draw.Image = Me.bmp_draw
     End Sub
 

@@ -62,16 +62,16 @@ Public Class Button
     Public Sub Set_Pressed(ByVal bool As Boolean)
         pressed = bool
         gfx_draw.Clear(Color.White)
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         If bool = True Then
-            rect_bmpdraw.Location = pos_pout
+            rect_bmppics.Location = pos_pout
         End If
 
-        ' DrawImage takes the destination rectangle before the source: rect_bmppics is where the
-        ' tile goes, and rect_bmpdraw picks it from the sheet.
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        ' DrawImage takes the destination rectangle before the source: rect_bmpdraw is where the
+        ' tile goes, and rect_bmppics picks it from the sheet.
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
     End Sub
 #End Region
@@ -96,14 +96,14 @@ Public Class Button
         ' tile.
         If runPaint Then
 
-            Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-            Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+            Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+            Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
             If pressed Then
-                rect_bmpdraw.Location = pos_pout
+                rect_bmppics.Location = pos_pout
             End If
 
-            gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
             pb_draw.Image = bmp_draw
 
             runPaint = False
@@ -115,19 +115,19 @@ Public Class Button
     ''' Uses the not-pressed hover tile whatever pressed holds.
     ''' </summary>
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
-        Dim rect_bmpdraw As New Rectangle(pos_npover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
     End Sub
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
     End Sub
@@ -138,8 +138,8 @@ Public Class Button
     Private Sub pb_draw_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
                             Handles pb_draw.MouseDown
 
-        Dim rect_bmpdraw As New Rectangle(pos_pover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_pover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
 
         If pressed Then
@@ -148,18 +148,18 @@ Public Class Button
             pressed = True
         End If
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
 
     End Sub
     Private Sub pb_draw_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
                                                                                     Handles pb_draw.MouseUp
-        Dim rect_bmpdraw As New Rectangle(pos_npover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         Set_Value()
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
     End Sub
 #End Region

@@ -69,13 +69,13 @@ Public Class Button_Radio
         Me.pos_pout.X = size_btn.X * value
         Me.pos_pover.X = size_btn.X * value
 
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         If pressed Then
-            rect_bmpdraw.Location = pos_pout
+            rect_bmppics.Location = pos_pout
         End If
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
     End Sub
@@ -84,13 +84,13 @@ Public Class Button_Radio
                                                                                 Handles pb_draw.Paint
         If runPaint Then
 
-            Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-            Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+            Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+            Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
             If pressed Then
-                rect_bmpdraw.Location = pos_pout
+                rect_bmppics.Location = pos_pout
             End If
-            gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
             pb_draw.Image = bmp_draw
 
@@ -100,24 +100,24 @@ Public Class Button_Radio
     End Sub
 
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
-        Dim rect_bmpdraw As New Rectangle(pos_npover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         ' A pressed radio shows the pressed hover tile instead.
         If pressed Then
-            rect_bmpdraw.Location = pos_pover
+            rect_bmppics.Location = pos_pover
         End If
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
     End Sub
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
         If pressed Then
-            rect_bmpdraw.Location = pos_pout
+            rect_bmppics.Location = pos_pout
         End If
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
     End Sub
@@ -125,8 +125,8 @@ Public Class Button_Radio
     Private Sub pb_draw_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
                                                                             Handles pb_draw.MouseDown
 
-        Dim rect_bmpdraw As New Rectangle(pos_pover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_pover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         ' A pressed radio ignores further clicks, so ref is not called twice for the same choice.
         If pressed Then
@@ -141,7 +141,7 @@ Public Class Button_Radio
         Set_Value()
 
         If pressed Then
-            gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
             pb_draw.Image = bmp_draw
         End If
 
@@ -164,8 +164,8 @@ Public Class Button_Radio
     ''' already pressed. This draws the plain pressed tile, not the hover one.
     ''' </summary>
     Public Sub ManualPress()
-        Dim rect_bmpdraw As New Rectangle(pos_pout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_pout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         Set_Value()
 
@@ -177,7 +177,7 @@ Public Class Button_Radio
 
         ResetFriends()
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
 
     End Sub
@@ -185,8 +185,8 @@ Public Class Button_Radio
     ''' Never calls ref, and returns without drawing when the button is already released.
     ''' </summary>
     Public Sub ResetRadio()
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         If pressed = False Then
             Exit Sub
@@ -194,7 +194,7 @@ Public Class Button_Radio
             pressed = False
         End If
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
 
     End Sub
@@ -203,8 +203,8 @@ Public Class Button_Radio
     ''' </summary>
     Public Sub PressButton()
 
-        Dim rect_bmpdraw As New Rectangle(pos_pout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_pout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         If pressed Then
             Exit Sub
@@ -214,7 +214,7 @@ Public Class Button_Radio
 
         ResetFriends()
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
 
     End Sub

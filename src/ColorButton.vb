@@ -66,11 +66,11 @@ Public Class ColorButton
 
         btn_color = clr
 
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
 
         ' The fill must follow DrawImage, or the tile would cover the swatch.
         gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
@@ -85,14 +85,14 @@ Public Class ColorButton
 
         If runPaint Then
 
-            Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-            Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+            Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+            Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
             If pressed Then
-                rect_bmpdraw.Location = pos_pout
+                rect_bmppics.Location = pos_pout
             End If
 
-            gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
             gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
             pb_draw.Image = bmp_draw
 
@@ -104,21 +104,21 @@ Public Class ColorButton
     End Sub
 
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
-        Dim rect_bmpdraw As New Rectangle(pos_npover, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npover, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         Dim brush_swatch As New SolidBrush(btn_color)
         gfx_draw.FillRectangle(brush_swatch, 7, 7, 18, 18)
         brush_swatch.Dispose()
         pb_draw.Image = bmp_draw
     End Sub
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         Dim brush_swatch As New SolidBrush(btn_color)
         gfx_draw.FillRectangle(brush_swatch, 7, 7, 18, 18)
         brush_swatch.Dispose()
@@ -131,12 +131,12 @@ Public Class ColorButton
     Private Sub pb_draw_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
                                             Handles pb_draw.MouseDown
 
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
         Set_Value()
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
         pb_draw.Image = bmp_draw
 
@@ -144,11 +144,11 @@ Public Class ColorButton
     Private Sub pb_draw_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
                                                                             Handles pb_draw.MouseUp
 
-        Dim rect_bmpdraw As New Rectangle(pos_npout, size_btn)
-        Dim rect_bmppics As New Rectangle(loc_zero, size_btn)
+        Dim rect_bmppics As New Rectangle(pos_npout, size_btn)
+        Dim rect_bmpdraw As New Rectangle(loc_zero, size_btn)
 
 
-        gfx_draw.DrawImage(bmp_pics, rect_bmppics, rect_bmpdraw, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, rect_bmpdraw, rect_bmppics, GraphicsUnit.Pixel)
         gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
         pb_draw.Image = bmp_draw
 

@@ -715,8 +715,8 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Load_SetupPictureBoxes()
         'Setup Picturebox Positions
-        Dim modePbHeightDiff As Integer = 40
-        Dim modePbLeftMost As Integer = 65
+        Dim fourColumnPbLeftMost As Integer = 40
+        Dim threeColumnPbLeftMost As Integer = 65
         Dim modePbTopMost As Integer = 68
         Dim colorPbTopMost As Integer = 144
         Dim toolPbTopMost As Integer = 225
@@ -730,36 +730,36 @@ Partial Public Class Form1
 
         'Setup form widgets and controls
         lblMode.Size = New Point((pbModeFree.Width * 4) + (pbWidthDiff * 3), 13)
-        ' modePbHeightDiff (40) is used as a left edge here, not a height. Rows based on it start
-        ' 25 pixels further left than rows based on modePbLeftMost (65).
-        lblMode.Location = New Point(modePbHeightDiff, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
+        ' Rows based on fourColumnPbLeftMost (40) start 25 pixels further left than rows based on
+        ' threeColumnPbLeftMost (65).
+        lblMode.Location = New Point(fourColumnPbLeftMost, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
         lblTool.Size = New Point((pbToolPencil.Width * 3) + (pbWidthDiff * 2), 13)
         ' The tool label sits below both tool rows: the top, plus two box heights, plus two
         ' 10-pixel gaps.
-        lblTool.Location = New Point(modePbLeftMost, toolPbTopMost + pbToolPencil.Height + optionHorizontalSpacer + pbToolPencil.Height + optionVerticalSpacer)
+        lblTool.Location = New Point(threeColumnPbLeftMost, toolPbTopMost + pbToolPencil.Height + optionHorizontalSpacer + pbToolPencil.Height + optionVerticalSpacer)
 
         'Set picturebox left-most, top-most boundaries
-        pbModeFree.Location = New Point(modePbHeightDiff, modePbTopMost)
-        pbModeVert.Location = New Point((modePbHeightDiff + ((pbModeVert.Width + pbWidthDiff) * 1)), modePbTopMost)
-        pbModeHori.Location = New Point((modePbHeightDiff + ((pbModeHori.Width + pbWidthDiff) * 2)), modePbTopMost)
-        pbModeQuad.Location = New Point((modePbHeightDiff + ((pbModeQuad.Width + pbWidthDiff) * 3)), modePbTopMost)
+        pbModeFree.Location = New Point(fourColumnPbLeftMost, modePbTopMost)
+        pbModeVert.Location = New Point((fourColumnPbLeftMost + ((pbModeVert.Width + pbWidthDiff) * 1)), modePbTopMost)
+        pbModeHori.Location = New Point((fourColumnPbLeftMost + ((pbModeHori.Width + pbWidthDiff) * 2)), modePbTopMost)
+        pbModeQuad.Location = New Point((fourColumnPbLeftMost + ((pbModeQuad.Width + pbWidthDiff) * 3)), modePbTopMost)
 
         'Setup form widgets and controls
         lblMode.Size = New Point((pbModeFree.Width * 4) + (pbWidthDiff * 3), 13)
-        lblMode.Location = New Point(modePbHeightDiff, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
+        lblMode.Location = New Point(fourColumnPbLeftMost, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
 
 
-        pbLeftColor.Location = New Point(modePbLeftMost, colorPbTopMost)
-        pbRightColor.Location = New Point(modePbLeftMost + ((pbRightColor.Width + pbWidthDiff) * 1), colorPbTopMost)
-        pbLinesize.Location = New Point(modePbLeftMost + ((pbRightColor.Width + pbWidthDiff) * 2), colorPbTopMost)
+        pbLeftColor.Location = New Point(threeColumnPbLeftMost, colorPbTopMost)
+        pbRightColor.Location = New Point(threeColumnPbLeftMost + ((pbRightColor.Width + pbWidthDiff) * 1), colorPbTopMost)
+        pbLinesize.Location = New Point(threeColumnPbLeftMost + ((pbRightColor.Width + pbWidthDiff) * 2), colorPbTopMost)
 
         ' The pencil and brush take columns 1 and 2 from the 40 base, leaving column 0 of the top
         ' tool row empty. Their width comes from pbToolBrush alone.
-        pbToolPencil.Location = New Point(modePbHeightDiff + ((pbToolBrush.Width + pbWidthDiff) * 1), toolPbTopMost)
-        pbToolBrush.Location = New Point(modePbHeightDiff + ((pbToolBrush.Width + pbWidthDiff) * 2), toolPbTopMost)
-        pbToolSelectbox.Location = New Point(modePbLeftMost, toolPbTopMost + pbToolSelectbox.Height + optionVerticalSpacer)
-        pbToolShapebox.Location = New Point(modePbLeftMost + ((pbToolShapebox.Width + pbWidthDiff) * 1), toolPbTopMost + pbToolShapebox.Height + optionVerticalSpacer)
-        pbToolEyedropper.Location = New Point(modePbLeftMost + ((pbToolShapebox.Width + pbWidthDiff) * 2), toolPbTopMost + pbToolEyedropper.Height + optionVerticalSpacer)
+        pbToolPencil.Location = New Point(fourColumnPbLeftMost + ((pbToolBrush.Width + pbWidthDiff) * 1), toolPbTopMost)
+        pbToolBrush.Location = New Point(fourColumnPbLeftMost + ((pbToolBrush.Width + pbWidthDiff) * 2), toolPbTopMost)
+        pbToolSelectbox.Location = New Point(threeColumnPbLeftMost, toolPbTopMost + pbToolSelectbox.Height + optionVerticalSpacer)
+        pbToolShapebox.Location = New Point(threeColumnPbLeftMost + ((pbToolShapebox.Width + pbWidthDiff) * 1), toolPbTopMost + pbToolShapebox.Height + optionVerticalSpacer)
+        pbToolEyedropper.Location = New Point(threeColumnPbLeftMost + ((pbToolShapebox.Width + pbWidthDiff) * 2), toolPbTopMost + pbToolEyedropper.Height + optionVerticalSpacer)
 
         'LINESIZE PICTUREBOXES
         pbLinesizeSelection1.Location = New Point(pbLinesize.Location.X, pbLinesize.Location.Y + (pbLinesize.Height * 1))
@@ -776,44 +776,44 @@ Partial Public Class Form1
 
         'TOOL OPTIONS
         'ShapeBox Options-------------------------------------------
-        pbOptionShapeboxTriangle.Location = New Point(modePbLeftMost, optionShapeboxPbTopMost)
-        pbOptionShapeboxRectangle.Location = New Point(modePbLeftMost + ((pbOptionShapeboxRectangle.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost)
-        pbOptionShapeboxDiamond.Location = New Point(modePbLeftMost + ((pbOptionShapeboxDiamond.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost)
+        pbOptionShapeboxTriangle.Location = New Point(threeColumnPbLeftMost, optionShapeboxPbTopMost)
+        pbOptionShapeboxRectangle.Location = New Point(threeColumnPbLeftMost + ((pbOptionShapeboxRectangle.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost)
+        pbOptionShapeboxDiamond.Location = New Point(threeColumnPbLeftMost + ((pbOptionShapeboxDiamond.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost)
         ' The second shape row is pushed down by one box height plus optionHorizontalSpacer, which
         ' serves here as a vertical gap of 10.
-        pbOptionShapeboxLine.Location = New Point(modePbLeftMost, optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
-        pbOptionShapeboxCircle.Location = New Point(modePbLeftMost + ((pbOptionShapeboxRectangle.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
-        pbOptionShapeboxStar.Location = New Point(modePbLeftMost + ((pbOptionShapeboxDiamond.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
+        pbOptionShapeboxLine.Location = New Point(threeColumnPbLeftMost, optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
+        pbOptionShapeboxCircle.Location = New Point(threeColumnPbLeftMost + ((pbOptionShapeboxRectangle.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
+        pbOptionShapeboxStar.Location = New Point(threeColumnPbLeftMost + ((pbOptionShapeboxDiamond.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost + (pbOptionShapeboxLine.Height + optionHorizontalSpacer))
 
         'Initially hide all tool options except what's required
         Run_ShapeboxOptionsHide()
 
 
         'BrushOptions
-        pbOptionBrushSquare.Location = New Point(modePbHeightDiff, optionBrushPbTopMost)
+        pbOptionBrushSquare.Location = New Point(fourColumnPbLeftMost, optionBrushPbTopMost)
         ' The brush options use the same four-column spacing from the 40 base as the mode row, at
         ' their own fixed top of 406.
-        pbOptionBrushCircle.Location = New Point(modePbHeightDiff + ((pbOptionBrushCircle.Width + pbWidthDiff) * 1), optionBrushPbTopMost)
-        pbOptionBrushChalkVert.Location = New Point(modePbHeightDiff + ((pbOptionBrushChalkVert.Width + pbWidthDiff) * 2), optionBrushPbTopMost)
-        pbOptionBrushChalkHori.Location = New Point(modePbHeightDiff + ((pbOptionBrushChalkHori.Width + pbWidthDiff) * 3), optionBrushPbTopMost)
+        pbOptionBrushCircle.Location = New Point(fourColumnPbLeftMost + ((pbOptionBrushCircle.Width + pbWidthDiff) * 1), optionBrushPbTopMost)
+        pbOptionBrushChalkVert.Location = New Point(fourColumnPbLeftMost + ((pbOptionBrushChalkVert.Width + pbWidthDiff) * 2), optionBrushPbTopMost)
+        pbOptionBrushChalkHori.Location = New Point(fourColumnPbLeftMost + ((pbOptionBrushChalkHori.Width + pbWidthDiff) * 3), optionBrushPbTopMost)
 
         'Initially hide all tool options except what's required
         Run_BrushOptionsHide()
 
 
         'Selectbox Options
-        pbOptionSelectboxFlipVert.Location = New Point(modePbLeftMost, optionShapeboxPbTopMost)
+        pbOptionSelectboxFlipVert.Location = New Point(threeColumnPbLeftMost, optionShapeboxPbTopMost)
         ' The selection options share top 389 with the shape options and start at the same X, so
         ' the two groups overlap on screen. Only hiding one group keeps the other readable.
-        pbOptionSelectboxFlipHori.Location = New Point(modePbLeftMost + ((pbOptionSelectboxFlipHori.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost)
-        pbOptionSelectboxRotate90c.Location = New Point(modePbLeftMost + ((pbOptionSelectboxRotate90c.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost)
+        pbOptionSelectboxFlipHori.Location = New Point(threeColumnPbLeftMost + ((pbOptionSelectboxFlipHori.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost)
+        pbOptionSelectboxRotate90c.Location = New Point(threeColumnPbLeftMost + ((pbOptionSelectboxRotate90c.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost)
 
         ' The second selection row has four columns from the 40 base, one more than the first row,
         ' which starts at 65.
-        pbOptionSelectboxSplitY.Location = New Point(modePbHeightDiff, optionShapeboxPbTopMost + (pbOptionSelectboxSplitY.Height + optionHorizontalSpacer))
-        pbOptionSelectboxSplitX.Location = New Point(modePbHeightDiff + ((pbOptionSelectboxSplitX.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost + (pbOptionSelectboxSplitX.Height + optionHorizontalSpacer))
-        pbOptionSelectboxSplitXY.Location = New Point(modePbHeightDiff + ((pbOptionSelectboxSplitXY.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost + (pbOptionSelectboxSplitXY.Height + optionHorizontalSpacer))
-        pbOptionSelectboxSplitAll.Location = New Point(modePbHeightDiff + ((pbOptionSelectboxSplitAll.Width + pbWidthDiff) * 3), optionShapeboxPbTopMost + (pbOptionSelectboxSplitAll.Height + optionHorizontalSpacer))
+        pbOptionSelectboxSplitY.Location = New Point(fourColumnPbLeftMost, optionShapeboxPbTopMost + (pbOptionSelectboxSplitY.Height + optionHorizontalSpacer))
+        pbOptionSelectboxSplitX.Location = New Point(fourColumnPbLeftMost + ((pbOptionSelectboxSplitX.Width + pbWidthDiff) * 1), optionShapeboxPbTopMost + (pbOptionSelectboxSplitX.Height + optionHorizontalSpacer))
+        pbOptionSelectboxSplitXY.Location = New Point(fourColumnPbLeftMost + ((pbOptionSelectboxSplitXY.Width + pbWidthDiff) * 2), optionShapeboxPbTopMost + (pbOptionSelectboxSplitXY.Height + optionHorizontalSpacer))
+        pbOptionSelectboxSplitAll.Location = New Point(fourColumnPbLeftMost + ((pbOptionSelectboxSplitAll.Width + pbWidthDiff) * 3), optionShapeboxPbTopMost + (pbOptionSelectboxSplitAll.Height + optionHorizontalSpacer))
 
         'Initially Hide all selectbox options
         Run_SelectboxOptionsHide()

@@ -118,11 +118,11 @@ Public Class Pencil
     End Sub
     Private Sub Draw_dot(pnt As Point)
         ' This always fills a single pixel, whatever the pen width.
-        Dim pen As New SolidBrush(pen_draw.Color)
+        Dim brush_dot As New SolidBrush(pen_draw.Color)
         Dim rect As New Rectangle(pnt.X, pnt.Y, 1, 1)
-        gfx_draw.FillRectangle(pen, rect)
+        gfx_draw.FillRectangle(brush_dot, rect)
         pb_draw.Image = bmp_draw
-        pen.Dispose()
+        brush_dot.Dispose()
     End Sub
     Private Sub Draw_line(line As Line)
         Draw_line_inDraw(line)

@@ -1021,19 +1021,19 @@ Public Class Selectbox
     End Sub
 
     ''' <summary>
-    ''' pasted is kept in temp because RemoveSelectionBox clears it. Both flags are cleared first so
-    ''' RemoveSelectionBox neither stamps the selection back nor records its own undo. Only the
-    ''' source hole is then recorded: start and end are the same box, and a pasted selection leaves
-    ''' no hole.
+    ''' pasted is kept in wasPasted because RemoveSelectionBox clears it. Both flags are cleared
+    ''' first so RemoveSelectionBox neither stamps the selection back nor records its own undo. Only
+    ''' the source hole is then recorded: start and end are the same box, and a pasted selection
+    ''' leaves no hole.
     ''' </summary>
     Public Sub CutSelectionToClipboard()
-        Dim temp As Boolean = pasted
+        Dim wasPasted As Boolean = pasted
         If selectionAvailable And currentAction = GlobalClass.SELECTBOXACTION.NONE Then
             Clipboard.SetImage(bmp_selection_copy)
             selectionAvailable = False
             selectionNeedsSaved = False
             RemoveSelectionBox()
-            If temp Then
+            If wasPasted Then
                 needsRectangle = False
             Else
                 needsRectangle = True
@@ -1057,12 +1057,12 @@ Public Class Selectbox
     ''' Same steps as CutSelectionToClipboard, without touching the clipboard.
     ''' </summary>
     Public Sub DeleteSelection()
-        Dim temp As Boolean = pasted
+        Dim wasPasted As Boolean = pasted
         If selectionAvailable And currentAction = GlobalClass.SELECTBOXACTION.NONE Then
             selectionAvailable = False
             selectionNeedsSaved = False
             RemoveSelectionBox()
-            If temp Then
+            If wasPasted Then
                 needsRectangle = False
             Else
                 needsRectangle = True

@@ -679,8 +679,7 @@ Public Class Shapebox
 
     ''' <summary>
     ''' DrawImage takes the destination rectangle first. This reads the canvas area at rect_save
-    ''' shifted by draw_offset into bmp_save at 0,0, so the variable named dest is the area being
-    ''' read.
+    ''' shifted by draw_offset into bmp_save at 0,0.
     ''' </summary>
     Private Sub CopyToSave()
         ' The previous bmp_save is disposed here, so one must already exist on first use.
@@ -689,11 +688,11 @@ Public Class Shapebox
 
         Dim dest As Rectangle
         Dim src As Rectangle
-        dest = New Rectangle(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y, bmp_save.Width, bmp_save.Height)
-        src = New Rectangle(0, 0, bmp_save.Width, bmp_save.Height)
+        src = New Rectangle(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y, bmp_save.Width, bmp_save.Height)
+        dest = New Rectangle(0, 0, bmp_save.Width, bmp_save.Height)
 
         Dim gfx As Graphics = Graphics.FromImage(bmp_save)
-        gfx.DrawImage(bmp_canvas, src, dest, GraphicsUnit.Pixel)
+        gfx.DrawImage(bmp_canvas, dest, src, GraphicsUnit.Pixel)
         gfx.Dispose()
     End Sub
 

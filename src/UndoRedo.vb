@@ -182,10 +182,10 @@ Public Class UndoRedo
         ' 0,0.
         src = New Rectangle(Me.offset_draw.X, Me.offset_draw.Y, Me.bmp_draw.Width, Me.bmp_draw.Height)
 
-        Dim size As Rectangle
-        size = New Rectangle(0, 0, Me.bmp_draw.Width, Me.bmp_draw.Height)
+        Dim dest As Rectangle
+        dest = New Rectangle(0, 0, Me.bmp_draw.Width, Me.bmp_draw.Height)
 
-        g.DrawImage(Me.bmp_canvas, size, src, GraphicsUnit.Pixel)
+        g.DrawImage(Me.bmp_canvas, dest, src, GraphicsUnit.Pixel)
 
         g.Dispose()
 
