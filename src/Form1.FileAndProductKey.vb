@@ -194,14 +194,14 @@ Partial Public Class Form1
     '-------------------------------------------------
     Private Sub GetDirectory(ByVal path As String, ByRef dir As String)
 
-        Dim extension As String = String.Empty
+        Dim character As String = String.Empty
         Dim iLoop As Integer = 0
 
         iLoop = path.Length - 1
 
         ' Scans backwards for the last '/' or '\'.
-        While (iLoop >= 0 And extension <> "/" And extension <> "\")
-            extension = path.Substring(iLoop, 1)
+        While (iLoop >= 0 And character <> "/" And character <> "\")
+            character = path.Substring(iLoop, 1)
             iLoop -= 1
         End While
 

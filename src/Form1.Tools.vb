@@ -579,17 +579,17 @@ Partial Public Class Form1
     Public Sub Run_ColorChangeEvent(ByVal value As Integer)
         FormClick()
         Dim cd As New ColorDialog
-        Dim ncoor As New Color
+        Dim newColor As New Color
         If cd.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ncoor = cd.Color
+            newColor = cd.Color
         Else
             Exit Sub
         End If
         Select Case value
             Case GlobalClass.ORIENTATION.LEFT
-                Set_LeftColor(ncoor)
+                Set_LeftColor(newColor)
             Case GlobalClass.ORIENTATION.RIGHT
-                Set_RightColor(ncoor)
+                Set_RightColor(newColor)
         End Select
     End Sub
     ''' <summary>
@@ -647,18 +647,18 @@ Partial Public Class Form1
     ''' is still stored as currentLinesize.
     ''' </summary>
     Public Sub Run_LinesizeChangeEvent(ByVal value As Integer)
-        Dim Image As Integer = 0
+        Dim imageIndex As Integer = 0
         Select Case value
             Case 1
-                Image = 0
+                imageIndex = 0
             Case 3
-                Image = 1
+                imageIndex = 1
             Case 5
-                Image = 2
+                imageIndex = 2
             Case 7
-                Image = 3
+                imageIndex = 3
         End Select
-        btn_linesize.Set_X(Image)
+        btn_linesize.Set_X(imageIndex)
         btn_linesize.Set_Pressed(False)
         currentLinesize = value
         Run_LinesizeHide()
