@@ -71,7 +71,6 @@ Public Class Selectbox
         bmp_canvas = canvas
         offset_draw.X = offset.X
         offset_draw.Y = offset.Y
-        CopyPointToPoint(offset, offset_draw)
         secondaryColor = second
         transparent = trans
     End Sub

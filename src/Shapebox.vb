@@ -714,20 +714,16 @@ Public Class Shapebox
         CreateSaveBox()
         CopyToSave()
 
-        With rect_save
-            ' The position passed is in canvas coordinates and matches where CopyToSave read the
-            ' snapshot.
-            ur_draw.AddToUndo(bmp_save, New Point(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y))
-        End With
+        ' The position passed is in canvas coordinates and matches where CopyToSave read the
+        ' snapshot.
+        ur_draw.AddToUndo(bmp_save, New Point(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y))
     End Sub
 
     Private Sub SaveRedo()
         CreateSaveBox()
         CopyToSave()
 
-        With rect_save
-            ur_draw.AddToRedo(bmp_save, New Point(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y))
-        End With
+        ur_draw.AddToRedo(bmp_save, New Point(rect_save.X + draw_offset.X, rect_save.Y + draw_offset.Y))
     End Sub
 #End Region
 
