@@ -58,63 +58,62 @@ Partial Public Class Form1
         btn_optionBrushChalkHori = New Button_Radio
 
         '---Button_Radio requires the other buttons of its group that it depends on.---
-        Dim btn1or3 As New Collection
+        Dim btn357 As New Collection
         ' Each collection holds the other buttons of one group and never the button it is handed
         ' to. The groups are line sizes (4 buttons), modes (4), tools (5), shapes (6) and brushes
         ' (4). To add a button to a group, add it to the collection of every other member and give
-        ' it a collection of all the rest. Read the Add calls rather than the variable names to
-        ' see which buttons a collection holds; for example, btnHoriVert also holds btn_modeQuad.
-        btn1or3.Add(btn_linesizeSelection3)
-        btn1or3.Add(btn_linesizeSelection5)
-        btn1or3.Add(btn_linesizeSelection7)
-        Dim btn1or5 As New Collection
-        btn1or5.Add(btn_linesizeSelection1)
-        btn1or5.Add(btn_linesizeSelection5)
-        btn1or5.Add(btn_linesizeSelection7)
-        Dim btn1or7 As New Collection
-        btn1or7.Add(btn_linesizeSelection1)
-        btn1or7.Add(btn_linesizeSelection3)
-        btn1or7.Add(btn_linesizeSelection7)
+        ' it a collection of all the rest. Each collection is named after the buttons it holds.
+        btn357.Add(btn_linesizeSelection3)
+        btn357.Add(btn_linesizeSelection5)
+        btn357.Add(btn_linesizeSelection7)
+        Dim btn157 As New Collection
+        btn157.Add(btn_linesizeSelection1)
+        btn157.Add(btn_linesizeSelection5)
+        btn157.Add(btn_linesizeSelection7)
+        Dim btn137 As New Collection
+        btn137.Add(btn_linesizeSelection1)
+        btn137.Add(btn_linesizeSelection3)
+        btn137.Add(btn_linesizeSelection7)
         Dim btn135 As New Collection
         btn135.Add(btn_linesizeSelection1)
         btn135.Add(btn_linesizeSelection3)
         btn135.Add(btn_linesizeSelection5)
-        Dim btnHoriVert As New Collection
-        btnHoriVert.Add(btn_modeVert)
-        btnHoriVert.Add(btn_modeHori)
-        btnHoriVert.Add(btn_modeQuad)
-        Dim btnFreeHori As New Collection
-        btnFreeHori.Add(btn_modeFree)
-        btnFreeHori.Add(btn_modeHori)
-        btnFreeHori.Add(btn_modeQuad)
-        Dim btnFreeVert As New Collection
-        btnFreeVert.Add(btn_modeFree)
-        btnFreeVert.Add(btn_modeVert)
-        btnFreeVert.Add(btn_modeQuad)
+        Dim btnVertHoriQuad As New Collection
+        btnVertHoriQuad.Add(btn_modeVert)
+        btnVertHoriQuad.Add(btn_modeHori)
+        btnVertHoriQuad.Add(btn_modeQuad)
+        Dim btnFreeHoriQuad As New Collection
+        btnFreeHoriQuad.Add(btn_modeFree)
+        btnFreeHoriQuad.Add(btn_modeHori)
+        btnFreeHoriQuad.Add(btn_modeQuad)
+        Dim btnFreeVertQuad As New Collection
+        btnFreeVertQuad.Add(btn_modeFree)
+        btnFreeVertQuad.Add(btn_modeVert)
+        btnFreeVertQuad.Add(btn_modeQuad)
         Dim btnFreeVertHori As New Collection
         btnFreeVertHori.Add(btn_modeFree)
         btnFreeVertHori.Add(btn_modeVert)
         btnFreeVertHori.Add(btn_modeHori)
-        Dim btnPencilSelectboxEyedropper As New Collection
-        btnPencilSelectboxEyedropper.Add(btn_toolBrush)
-        btnPencilSelectboxEyedropper.Add(btn_toolSelectbox)
-        btnPencilSelectboxEyedropper.Add(btn_toolShapebox)
-        btnPencilSelectboxEyedropper.Add(btn_toolEyedropper)
-        Dim btnBrushSelectboxEyedropper As New Collection
-        btnBrushSelectboxEyedropper.Add(btn_toolPencil)
-        btnBrushSelectboxEyedropper.Add(btn_toolSelectbox)
-        btnBrushSelectboxEyedropper.Add(btn_toolShapebox)
-        btnBrushSelectboxEyedropper.Add(btn_toolEyedropper)
-        Dim btnPencilBrushEyedropper As New Collection
-        btnPencilBrushEyedropper.Add(btn_toolPencil)
-        btnPencilBrushEyedropper.Add(btn_toolBrush)
-        btnPencilBrushEyedropper.Add(btn_toolShapebox)
-        btnPencilBrushEyedropper.Add(btn_toolEyedropper)
-        Dim btnPencilBrushSelectbox As New Collection
-        btnPencilBrushSelectbox.Add(btn_toolPencil)
-        btnPencilBrushSelectbox.Add(btn_toolBrush)
-        btnPencilBrushSelectbox.Add(btn_toolSelectbox)
-        btnPencilBrushSelectbox.Add(btn_toolEyedropper)
+        Dim btnBrushSelectboxShapeboxEyedropper As New Collection
+        btnBrushSelectboxShapeboxEyedropper.Add(btn_toolBrush)
+        btnBrushSelectboxShapeboxEyedropper.Add(btn_toolSelectbox)
+        btnBrushSelectboxShapeboxEyedropper.Add(btn_toolShapebox)
+        btnBrushSelectboxShapeboxEyedropper.Add(btn_toolEyedropper)
+        Dim btnPencilSelectboxShapeboxEyedropper As New Collection
+        btnPencilSelectboxShapeboxEyedropper.Add(btn_toolPencil)
+        btnPencilSelectboxShapeboxEyedropper.Add(btn_toolSelectbox)
+        btnPencilSelectboxShapeboxEyedropper.Add(btn_toolShapebox)
+        btnPencilSelectboxShapeboxEyedropper.Add(btn_toolEyedropper)
+        Dim btnPencilBrushShapeboxEyedropper As New Collection
+        btnPencilBrushShapeboxEyedropper.Add(btn_toolPencil)
+        btnPencilBrushShapeboxEyedropper.Add(btn_toolBrush)
+        btnPencilBrushShapeboxEyedropper.Add(btn_toolShapebox)
+        btnPencilBrushShapeboxEyedropper.Add(btn_toolEyedropper)
+        Dim btnPencilBrushSelectboxEyedropper As New Collection
+        btnPencilBrushSelectboxEyedropper.Add(btn_toolPencil)
+        btnPencilBrushSelectboxEyedropper.Add(btn_toolBrush)
+        btnPencilBrushSelectboxEyedropper.Add(btn_toolSelectbox)
+        btnPencilBrushSelectboxEyedropper.Add(btn_toolEyedropper)
         Dim btnPencilBrushSelectboxShapebox As New Collection
         btnPencilBrushSelectboxShapebox.Add(btn_toolPencil)
         btnPencilBrushSelectboxShapebox.Add(btn_toolBrush)
@@ -304,7 +303,7 @@ Partial Public Class Form1
             New Point(0, pbLinesizeSelection1.Height * 1), _
             New Point(0, pbLinesizeSelection1.Height * 3), _
             True, _
-            btn1or3)
+            btn357)
         btn_linesizeSelection3.Setup( _
             3, _
             New Button_Radio.Send(AddressOf Run_LinesizeChangeEvent), _
@@ -315,7 +314,7 @@ Partial Public Class Form1
             New Point(pbLinesizeSelection3.Width * 1, pbLinesizeSelection3.Height * 1), _
             New Point(pbLinesizeSelection3.Width * 1, pbLinesizeSelection3.Height * 3), _
             False, _
-            btn1or5)
+            btn157)
         btn_linesizeSelection5.Setup( _
             5, _
             New Button_Radio.Send(AddressOf Run_LinesizeChangeEvent), _
@@ -326,7 +325,7 @@ Partial Public Class Form1
             New Point(pbLinesizeSelection5.Width * 2, pbLinesizeSelection5.Height * 1), _
             New Point(pbLinesizeSelection5.Width * 2, pbLinesizeSelection5.Height * 3), _
             False, _
-            btn1or7)
+            btn137)
         btn_linesizeSelection7.Setup( _
             7, _
             New Button_Radio.Send(AddressOf Run_LinesizeChangeEvent), _
@@ -350,7 +349,7 @@ Partial Public Class Form1
             New Point(0, pbModeFree.Height * 1), _
             New Point(0, pbModeFree.Height * 1), _
             False, _
-            btnHoriVert)
+            btnVertHoriQuad)
         btn_modeVert.Setup( _
             GlobalClass.MMODE.VERT, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
@@ -361,7 +360,7 @@ Partial Public Class Form1
             New Point(pbModeVert.Width * 1, pbModeVert.Height * 1), _
             New Point(pbModeVert.Width * 1, pbModeVert.Height * 1), _
             False, _
-            btnFreeHori)
+            btnFreeHoriQuad)
         btn_modeHori.Setup( _
             GlobalClass.MMODE.HORI, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
@@ -372,7 +371,7 @@ Partial Public Class Form1
             New Point(pbModeHori.Width * 2, pbModeHori.Height * 1), _
             New Point(pbModeHori.Width * 2, pbModeHori.Height * 1), _
             False, _
-            btnFreeVert)
+            btnFreeVertQuad)
         btn_modeQuad.Setup( _
             GlobalClass.MMODE.QUAD, _
             New Button_Radio.Send(AddressOf Run_ModeChangeEvent), _
@@ -395,7 +394,7 @@ Partial Public Class Form1
             New Point(0, pbToolPencil.Height * 1), _
             New Point(0, pbToolPencil.Height * 1), _
             True, _
-            btnPencilSelectboxEyedropper)
+            btnBrushSelectboxShapeboxEyedropper)
         btn_toolBrush.Setup( _
             GlobalClass.TOOL.BRUSH, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
@@ -406,7 +405,7 @@ Partial Public Class Form1
             New Point(pbToolBrush.Width * 1, pbToolBrush.Height * 1), _
             New Point(pbToolBrush.Width * 1, pbToolBrush.Height * 1), _
             False, _
-            btnBrushSelectboxEyedropper)
+            btnPencilSelectboxShapeboxEyedropper)
         btn_toolSelectbox.Setup( _
             GlobalClass.TOOL.SELECTBOX, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
@@ -417,7 +416,7 @@ Partial Public Class Form1
             New Point(pbToolSelectbox.Width * 2, pbToolSelectbox.Height * 1), _
             New Point(pbToolSelectbox.Width * 2, pbToolSelectbox.Height * 1), _
             False, _
-            btnPencilBrushEyedropper)
+            btnPencilBrushShapeboxEyedropper)
         ' The shapebox tool draws from bmp_shapeboxes column 0, which are the same cells as the
         ' triangle option, not from bmp_tools. As a result the tool strip is used only for columns
         ' 0 to 3. The eyedropper passes EYEDROPPER (4) but draws from tools column 3.
@@ -431,7 +430,7 @@ Partial Public Class Form1
             New Point(0, pbToolShapebox.Height * 1), _
             New Point(0, pbToolShapebox.Height * 1), _
             False, _
-            btnPencilBrushSelectbox)
+            btnPencilBrushSelectboxEyedropper)
         btn_toolEyedropper.Setup( _
             GlobalClass.TOOL.EYEDROPPER, _
             New Button_Radio.Send(AddressOf Run_ToolChangeEvent), _
