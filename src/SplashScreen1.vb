@@ -6,12 +6,12 @@ Partial Public NotInheritable Class SplashScreen1
         '...Assembly Title.
         If My.Application.Info.Title <> "" Then
             ApplicationTitle.Text = My.Application.Info.Title
-            ApplicationTitle.Text &= Chr(13) & "for"
-            ApplicationTitle.Text &= Chr(13) & "Windows"
+            ApplicationTitle.Text &= vbCr & "for"
+            ApplicationTitle.Text &= vbCr & "Windows"
         Else
             ApplicationTitle.Text = System.IO.Path.GetFileNameWithoutExtension(My.Application.Info.AssemblyName)
-            ApplicationTitle.Text &= Chr(13) & "for"
-            ApplicationTitle.Text &= Chr(13) & "Windows"
+            ApplicationTitle.Text &= vbCr & "for"
+            ApplicationTitle.Text &= vbCr & "Windows"
         End If
 
 
