@@ -744,10 +744,6 @@ Partial Public Class Form1
         pbModeHori.Location = New Point((fourColumnPbLeftMost + ((pbModeHori.Width + pbWidthDiff) * 2)), modePbTopMost)
         pbModeQuad.Location = New Point((fourColumnPbLeftMost + ((pbModeQuad.Width + pbWidthDiff) * 3)), modePbTopMost)
 
-        'Setup form widgets and controls
-        lblMode.Size = New Point((pbModeFree.Width * 4) + (pbWidthDiff * 3), 13)
-        lblMode.Location = New Point(fourColumnPbLeftMost, modePbTopMost + pbModeFree.Height + optionVerticalSpacer)
-
 
         pbLeftColor.Location = New Point(threeColumnPbLeftMost, colorPbTopMost)
         pbRightColor.Location = New Point(threeColumnPbLeftMost + ((pbRightColor.Width + pbWidthDiff) * 1), colorPbTopMost)
